@@ -1,0 +1,57 @@
+Partial Class Mr_Smith
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents MouseMarkerFrame As System.Windows.Forms.GroupBox
+    Friend WithEvents MouseMarker As System.Windows.Forms.Label
+    Friend WithEvents Markers As System.Windows.Forms.GroupBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents MarkerType As System.Windows.Forms.GroupBox
+    Friend WithEvents SelectZmarker As System.Windows.Forms.RadioButton
+    Friend WithEvents SelectYmarker As System.Windows.Forms.RadioButton
+    Friend WithEvents SelectGmarker As System.Windows.Forms.RadioButton
+    Friend WithEvents SelectSmarker As System.Windows.Forms.RadioButton
+    Friend WithEvents SelectNormarize As System.Windows.Forms.CheckBox
+    Friend WithEvents All_Clear As System.Windows.Forms.MenuItem
+    Friend WithEvents All_End As System.Windows.Forms.MenuItem
+    Friend WithEvents Pset_Z As System.Windows.Forms.MenuItem
+    Friend WithEvents Pset_Y As System.Windows.Forms.MenuItem
+    Friend WithEvents Pset_S11 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem8 As System.Windows.Forms.MenuItem
+    Friend WithEvents EraseMarker As System.Windows.Forms.MenuItem
+    Friend WithEvents SerialElement As System.Windows.Forms.MenuItem
+    Friend WithEvents Rotate_SX As System.Windows.Forms.MenuItem
+    Friend WithEvents Rotate_SC As System.Windows.Forms.MenuItem
+    Friend WithEvents Rotate_SL As System.Windows.Forms.MenuItem
+    Friend WithEvents Rotate_SR As System.Windows.Forms.MenuItem
+    Friend WithEvents PararelElement As System.Windows.Forms.MenuItem
+    Friend WithEvents Rotate_PX As System.Windows.Forms.MenuItem
+    Friend WithEvents Rotare_PC As System.Windows.Forms.MenuItem
+    Friend WithEvents Rotate_PL As System.Windows.Forms.MenuItem
+    Friend WithEvents Rotate_PR As System.Windows.Forms.MenuItem
+    Friend WithEvents ComplexElement As System.Windows.Forms.MenuItem
+    Friend WithEvents Rotate_Z As System.Windows.Forms.MenuItem
+    Friend WithEvents Rotate_Y As System.Windows.Forms.MenuItem
+    Friend WithEvents Rotate_Line As System.Windows.Forms.MenuItem
+    Friend WithEvents Rotate_Line_M As System.Windows.Forms.MenuItem
+    Friend WithEvents Rotate_Line_W As System.Windows.Forms.MenuItem
+    Friend WithEvents Rotate_Line_P As System.Windows.Forms.MenuItem
+    Friend WithEvents M_program As System.Windows.Forms.MenuItem
+    Friend WithEvents M_marker As System.Windows.Forms.MenuItem
+    Friend WithEvents M_Rotate As System.Windows.Forms.MenuItem
+    Friend WithEvents M_Circle As System.Windows.Forms.MenuItem
+    Friend WithEvents CircleConstR As System.Windows.Forms.MenuItem
+    Friend WithEvents CircleConstG As System.Windows.Forms.MenuItem
+    Friend WithEvents CircleConstX As System.Windows.Forms.MenuItem
+    Friend WithEvents CircleConstB As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
+    Friend WithEvents CircleConstSWR As System.Windows.Forms.MenuItem
+    Friend WithEvents M_option As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
+    Friend WithEvents EraseCarsor As System.Windows.Forms.MenuItem
+    Friend WithEvents EraseCircleR As System.Windows.Forms.MenuItem
+    Friend WithEvents EraseCircleG As System.Windows.Forms.MenuItem
+    Friend WithEvents EraseCircleX As System.Windows.Forms.MenuItem
+End Class
