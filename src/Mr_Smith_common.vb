@@ -379,7 +379,7 @@ flgFALSE:
                 Case mkG
                     Mr.dispZ(Z, Spara, Sre, Sdex)
                     Sim = "U"
-                Case mkS
+                Case Mr_Smith_common.mkS
                     ' x is a linear magnitude shown in dB. Example: 0.5 gives about −6.02. Str
                     ' puts a leading space before non-negative numbers, and that space counts
                     ' toward the 6-character cut.
@@ -442,7 +442,7 @@ flgFALSE:
                     Mr.dispZ(Z, Spara, Sre, Sdex)
                     Sre = utl1_0.RightStr(Sre, 8) : Sdex = utl1_0.LeftStr(Sdex, 8)
                     Sim = "U "
-                Case mkS
+                Case Mr_Smith_common.mkS
                     Sre = utl1_0.RightStr(Left(Str(20.0 * utl1_0.Log10(x)), 6), 7)
                     Sdex = utl1_0.LeftStr(Left(Str(y), 5), 5)
                     Spara = "dB ∠"

@@ -6,8 +6,8 @@ Public Class SetMarker
         ' shared members of Mr_Smith_common.
         Dim MSmith_Marker As New Mr_Smith_Marker
         Dim utl As New UTL1
-        Dim Sts As Mr_Smith_common.MSET_Type = Mr_Smith_common.MkrSetSts
-        Dim Msts As Mr_Smith_common.MARKER_Type = Mr_Smith_common.MkrSetSts
+        Dim Sts As MarkerSettingStatus = Mr_Smith_common.MkrSetSts
+        Dim Msts As MarkerSettingStatus = Mr_Smith_common.MkrSetSts
         Dim kV As Integer
         Dim Mchk As Boolean = False
 
@@ -109,8 +109,8 @@ Public Class SetMarker
         Dim sys As New Mr_Smith_common
         Dim MSmith_Marker As New Mr_Smith_Marker
         Dim utl As New UTL1
-        Dim Sts As Mr_Smith_common.MSET_Type = Mr_Smith_common.MkrSetSts
-        Dim Msts As Mr_Smith_common.MARKER_Type = Mr_Smith_common.MkrSetSts
+        Dim Sts As MarkerSettingStatus = Mr_Smith_common.MkrSetSts
+        Dim Msts As MarkerSettingStatus = Mr_Smith_common.MkrSetSts
         Dim kV As Integer
         Dim Mchk As Boolean = True
         Dim Mset As Boolean = False
