@@ -86,7 +86,8 @@ Public Class EraseSWR
             ' 消去目盛りがなかった場合
             Call NoItemMsg()
 
-            ' Disposing inside Load closes the dialog before it is shown.
+            ' Closing and disposing inside Load end the dialog before it is shown.
+            Me.Close()
             Me.Dispose()  ' このFormをマーク削除
             Exit Sub
         End If
@@ -193,6 +194,7 @@ Public Class EraseSWR
             Call NoItemMsg()
             ' Mode is reset only on this path, not when Load finds nothing.
             OptMenu.Mode = 0
+            Me.Close()
             Me.Dispose()  ' このFormをマーク削除
             Exit Sub
         End If
@@ -202,6 +204,7 @@ Public Class EraseSWR
     '  Exit [ Exit ] Button処理
     '
     Private Sub ExitButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitButton.Click
+        Me.Close()
         Me.Dispose()
     End Sub
 

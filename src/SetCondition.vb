@@ -159,7 +159,8 @@ Public Class SetCondition
             Zo.Im = InputZoIm
             Sys.FrqChanged = True
             MkrSave = True
-            ' No DialogResult is set on this path. The dialog is closed by disposing it.
+            ' The dialog is closed before it is disposed, so its owner is enabled again.
+            Call Close()
             Call Dispose()
         End If
     End Sub
@@ -196,6 +197,7 @@ Public Class SetCondition
     End Sub
 
     Private Sub Cansel_Button_Click(sender As System.Object, e As System.EventArgs) Handles Cansel_Button.Click
+        Call Close()
         Call Dispose()
     End Sub
 

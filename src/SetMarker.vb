@@ -416,6 +416,7 @@ Public Class SetMarker
             Mr_Smith.MaskRedraw = True
             Mr_Smith_common.MkrSave = False
 
+            Me.Close()
             Me.Dispose()
         End If
 
@@ -441,6 +442,7 @@ Public Class SetMarker
             Mr_Smith_common.ActiveMarker = Mr_Smith_common.LastMarker
             Mr_Smith_common.MkrSetSts.EndStatus = False
         End If
+        Me.Close()
         Me.Dispose()
     End Sub
 

@@ -85,6 +85,7 @@ Public Class SetRotate
         ' FragR is cleared on every Close path, so a later Close without Set commits nothing.
         ParamRotate.FragR = False
         MkrSave = False
+        Call Close()
         Call Dispose()
     End Sub
 
@@ -94,6 +95,7 @@ Public Class SetRotate
         If ParamRotate.FragR = True Then
             ParamRotate.FragR = False
         End If
+        Call Close()
         Call Dispose()
     End Sub
 

@@ -168,6 +168,7 @@ Public Class SetRotate2
         End If
         ParamRotate.FragR = False
         MkrSave = False
+        Close()
         Dispose()
 
     End Sub
@@ -179,6 +180,7 @@ Public Class SetRotate2
         If ParamRotate.FragR = True Then
             ParamRotate.FragR = False
         End If
+        Close()
         Dispose()
 
     End Sub

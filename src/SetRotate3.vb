@@ -116,6 +116,7 @@ Public Class SetRotate3
         ParamRotate.FragR = False
         MkrSave = False
         ' ControlBox is False, so Close and Cancel are the only ways this dialog ends.
+        Me.Close()
         Me.Dispose()
     End Sub
     Private Sub CanselButton_Click(sender As System.Object, e As System.EventArgs) Handles CanselButton.Click
@@ -123,6 +124,7 @@ Public Class SetRotate3
         If ParamRotate.FragR = True Then
             ParamRotate.FragR = False
         End If
+        Me.Close()
         Me.Dispose()
     End Sub
     Private Sub InitRotateFormLN()

@@ -102,6 +102,7 @@ Public Class SetSWR
             'リミットに達したか調べる
             If IPos = IMax Then
                 LastCsrMsg()
+                Me.Close()
                 Me.Dispose()
                 Exit Sub
             End If
@@ -133,6 +134,7 @@ Public Class SetSWR
     End Function
 
     Private Sub ExitButton_Click(sender As System.Object, e As System.EventArgs) Handles ExitButton.Click
+        Me.Close()
         Me.Dispose()
     End Sub
     '最大数に達した時のエラーメッセージ
