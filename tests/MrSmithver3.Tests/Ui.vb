@@ -1,0 +1,129 @@
+Imports System.Collections.Generic
+Imports System.Diagnostics
+Imports System.IO
+Imports System.Reflection
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Starts the program once through its own Main, on a UI thread of its own, in an empty folder,
+''' and runs each test step on that thread. Dialogs that the steps open are answered in order by
+''' the answers queued with Answer; every message box text is kept in Messages.
+''' </summary>
+Friend Module Ui
+    Friend ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "mrsmith-tests-" & Process.GetCurrentProcess().Id)
+    Friend ReadOnly Messages As New List(Of String)
+    Private ReadOnly Answers As New Queue(Of Action(Of Form))
+    Private ReadOnly Answered As New HashSet(Of Form)
+    Private MainForm As Mr_Smith
+    Private Failure As String
+
+    ''' <summary>The main form, after the splash and the condition dialog of the start.</summary>
+    Friend ReadOnly Property Main As Mr_Smith
+        Get
+            SyncLock Answers
+                If MainForm Is Nothing Then Start()
+            End SyncLock
+            Return MainForm
+        End Get
+    End Property
+
+    Private Sub Start()
+        Dim shown As New ManualResetEvent(False)
+        Directory.CreateDirectory(Folder)
+        Directory.SetCurrentDirectory(Folder)
+        Answer(Of SetCondition)(Sub(d) d.OK_button.PerformClick())
+        Dim t As New Thread(
+            Sub()
+                Dim ticker As New Windows.Forms.Timer With {.Interval = 50}
+                AddHandler ticker.Tick,
+                    Sub()
+                        If MainForm Is Nothing Then
+                            For Each f As Form In Application.OpenForms
+                                If TypeOf f Is Mr_Smith AndAlso f.Visible Then MainForm = f : shown.Set()
+                            Next
+                        End If
+                        AnswerDialog()
+                    End Sub
+                ticker.Start()
+                Global.Mr_Smith_ver3.My.MyApplication.Main(New String() {})
+            End Sub)
+        t.SetApartmentState(ApartmentState.STA)
+        t.IsBackground = True
+        t.Start()
+        If Not shown.WaitOne(60000) Then Throw New TimeoutException("the main window did not show")
+        Pump(500)
+    End Sub
+
+    ''' <summary>Lets the UI thread handle its timers and paints for the given time.</summary>
+    Friend Sub Pump(ms As Integer)
+        Dim until As Date = Now.AddMilliseconds(ms)
+        Run(Sub()
+                Do
+                    Application.DoEvents()
+                    Thread.Sleep(10)
+                Loop While Now < until
+            End Sub)
+    End Sub
+
+    Private LastSeen As Form, SeenAt As Date
+
+    ''' <summary>Answers the newest open dialog with the next queued answer.</summary>
+    Private Sub AnswerDialog()
+        Dim dialog As Form = Nothing
+        For Each f As Form In Application.OpenForms
+            If f IsNot MainForm AndAlso f.Visible AndAlso Not f.IsDisposed AndAlso Not Answered.Contains(f) Then dialog = f
+        Next
+        If dialog Is Nothing OrElse TypeOf dialog Is Opening Then Exit Sub
+        If dialog.GetType().Name = "MessageBoxForm" Then
+            Dim text As FieldInfo = dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+            Messages.Add(CStr(text.GetValue(dialog)))
+        End If
+        If Answers.Count = 0 Then
+            ' A dialog nobody answers is cancelled after ten seconds, so a test fails instead of hanging.
+            If dialog IsNot LastSeen Then LastSeen = dialog : SeenAt = Now
+            If (Now - SeenAt).TotalSeconds < 10 Then Exit Sub
+            Failure = "unanswered dialog " & dialog.GetType().Name & " " & dialog.Text
+            Answered.Add(dialog)
+            dialog.DialogResult = DialogResult.Cancel
+            Exit Sub
+        End If
+        Answered.Add(dialog)
+        Answers.Dequeue()(dialog)
+    End Sub
+
+    ''' <summary>Queues the answer to the next dialog, which must be a T.</summary>
+    Friend Sub Answer(Of T As Form)(act As Action(Of T))
+        Answers.Enqueue(Sub(f)
+                            If TypeOf f IsNot T Then
+                                Failure = "expected " & GetType(T).Name & ", got " & f.GetType().Name & " " & f.Text
+                                f.DialogResult = DialogResult.Cancel
+                            Else
+                                act(DirectCast(f, T))
+                            End If
+                        End Sub)
+    End Sub
+
+    ''' <summary>Queues the answer to the next message box.</summary>
+    Friend Sub Answer(result As DialogResult)
+        Answers.Enqueue(Sub(f) f.DialogResult = result)
+    End Sub
+
+    ''' <summary>Runs a step on the UI thread; every queued answer must be used by its end.</summary>
+    Friend Sub Run(act As Action)
+        Failure = Nothing
+        MainForm.Invoke(act)
+        MainForm.Invoke(New Action(AddressOf Application.DoEvents))
+        Dim left As Integer = Answers.Count
+        Answers.Clear()
+        If Failure IsNot Nothing Then Throw New Xunit.Sdk.XunitException(Failure)
+        If left > 0 Then Throw New Xunit.Sdk.XunitException(left & " dialog answer(s) not used")
+    End Sub
+
+    ''' <summary>Raises a protected On... event method of a control, as Windows does.</summary>
+    Friend Sub Raise(c As Control, name As String, e As EventArgs)
+        Dim m As MethodInfo = GetType(Control).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance)
+        m.Invoke(c, New Object() {e})
+    End Sub
+End Module
