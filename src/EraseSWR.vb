@@ -86,9 +86,9 @@ Public Class EraseSWR
             ' 消去目盛りがなかった場合
             Call NoItemMsg()
 
-            ' Closing and disposing inside Load end the dialog before it is shown.
+            ' Closing inside Load ends the dialog before it is shown. It is not disposed here,
+            ' because ShowDialog still uses it when Load returns.
             Me.Close()
-            Me.Dispose()  ' このFormをマーク削除
             Exit Sub
         End If
 

@@ -90,7 +90,9 @@ Friend Module Ui
             Exit Sub
         End If
         Answered.Add(dialog)
-        Answers.Dequeue()(dialog)
+        ' Posted rather than run here, so the timer can tick again and answer the dialogs it opens.
+        Dim act As Action(Of Form) = Answers.Dequeue()
+        dialog.BeginInvoke(New Action(Sub() act(dialog)))
     End Sub
 
     ''' <summary>Queues the answer to the next dialog, which must be a T.</summary>
@@ -119,11 +121,53 @@ Friend Module Ui
         Answers.Clear()
         If Failure IsNot Nothing Then Throw New Xunit.Sdk.XunitException(Failure)
         If left > 0 Then Throw New Xunit.Sdk.XunitException(left & " dialog answer(s) not used")
+        If Not MainForm.Enabled Then Throw New Xunit.Sdk.XunitException("a dialog left the main window disabled")
     End Sub
 
     ''' <summary>Raises a protected On... event method of a control, as Windows does.</summary>
     Friend Sub Raise(c As Control, name As String, e As EventArgs)
-        Dim m As MethodInfo = GetType(Control).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance)
-        m.Invoke(c, New Object() {e})
+        c.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {e})
     End Sub
+
+    ''' <summary>Types text into a box and leaves it, as a user does.</summary>
+    Friend Sub Enter(box As TextBox, text As String)
+        box.Text = text
+        Raise(box, "OnLeave", EventArgs.Empty)
+    End Sub
+
+    ''' <summary>File > New with the given conditions: one frequency, or a sweep of points.</summary>
+    Friend Sub NewJob(Optional points As Integer = 1, Optional zoIm As String = "0")
+        Dim m As Mr_Smith = Main
+        If Not MkrSave Then Answer(DialogResult.No)
+        Answer(Of SetCondition)(
+            Sub(d)
+                d.FrqSweepMode.Checked = points > 1
+                If points > 1 Then
+                    Enter(d.StaFrq, "500M") : Enter(d.StpFrq, "1.5G") : Enter(d.PointFrq, CStr(points))
+                Else
+                    Enter(d.CtrFrq, "1G")
+                End If
+                Enter(d.ZoReal, "50") : Enter(d.ZoImag, zoIm) : Enter(d.Ep, "1")
+                d.OK_button.PerformClick()
+            End Sub)
+        Run(Sub() m.All_Clear.PerformClick())
+        Pump(200)
+    End Sub
+
+    ''' <summary>Marker > Impedance, Admittance or Reflection coefficient with the typed values.</summary>
+    Friend Sub AddMarker(re As String, im As String, Optional menu As MenuItem = Nothing)
+        Dim m As Mr_Smith = Main
+        Answer(Of SetMarker)(Sub(d)
+                                 d.ZRe.Text = re : d.ZIm.Text = im
+                                 If Sys.FrqSweep Then d.SET_Button.PerformClick()
+                                 d.OK_button.PerformClick()
+                             End Sub)
+        Run(Sub() If menu Is Nothing Then m.Pset_Z.PerformClick() Else menu.PerformClick())
+    End Sub
+
+    ''' <summary>The impedance that marker n holds at frequency point f.</summary>
+    Friend Function Z(n As Integer, Optional f As Integer = 0) As COMPLEX
+        Dim mk As New Mr_Smith_Marker
+        mk.LoadMarker(f, n, 0, Z.Re, Z.Im)
+    End Function
 End Module
