@@ -53,7 +53,7 @@ Partial Class SetMarker
         Me.j.Font = New System.Drawing.Font("ＭＳ Ｐゴシック", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.j.Location = New System.Drawing.Point(91, 26)
         Me.j.Name = "j"
-        Me.j.Size = New System.Drawing.Size(20, 12)
+        Me.j.Size = New System.Drawing.Size(20, 16)
         Me.j.TabIndex = 42
         Me.j.Text = "+j"
         Me.j.TextAlign = System.Drawing.ContentAlignment.MiddleRight
@@ -62,7 +62,7 @@ Partial Class SetMarker
         '
         Me.Unit.Location = New System.Drawing.Point(157, 26)
         Me.Unit.Name = "Unit"
-        Me.Unit.Size = New System.Drawing.Size(36, 12)
+        Me.Unit.Size = New System.Drawing.Size(36, 16)
         Me.Unit.TabIndex = 41
         Me.Unit.Text = "Ω"
         '
@@ -98,7 +98,7 @@ Partial Class SetMarker
         Me.Zvalue.Font = New System.Drawing.Font("MS UI Gothic", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.Zvalue.Location = New System.Drawing.Point(48, 22)
         Me.Zvalue.Name = "Zvalue"
-        Me.Zvalue.Size = New System.Drawing.Size(104, 12)
+        Me.Zvalue.Size = New System.Drawing.Size(104, 16)
         Me.Zvalue.TabIndex = 37
         Me.Zvalue.Text = "Label2"
         '
