@@ -385,7 +385,7 @@ Class Plot_Graph
         ' Lextend is reused from here on as the running length.
         Lextend = 0
 
-        For i = 0 To Dstep
+        For i = 1 To Dstep
 
             Lextend = Lextend + L
 

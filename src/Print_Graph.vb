@@ -278,9 +278,9 @@ Public Class Print_Graph
         L = Lextend / Dstep
         Zs.Re = Zstart.Re
         Zs.Im = Zstart.Im
-        For m As Integer = 0 To Dstep
-            ' Lstep is incremented before use and the loop runs Dstep+1 times, so the final length
-            ' is Lextend*(Dstep+1)/Dstep. For example, 0.5 in 10 steps ends at 0.55.
+        For m As Integer = 1 To Dstep
+            ' Lstep is incremented before use and the loop runs Dstep times, so the final length
+            ' is Lextend. For example, 0.5 in 10 steps ends at 0.5.
             Lstep = Lstep + L
             ' Each point is computed afresh from Zstart, so rounding does not build up along the
             ' path.

@@ -241,7 +241,7 @@ Public Class SetRotate3
                 rot1.SetCountLnp(vStr, sbValue3)
         End Select
 
-        sbValue3 = mr_smith1.InvScroll(sbValue2, VScroll2.Maximum, VScroll2.Minimum)
+        sbValue3 = mr_smith1.InvScroll(sbValue3, VScroll2.Maximum, VScroll2.Minimum)
         sbValue2 = CInt(sbValue3)
 
         VScroll2.Value = sbValue2
