@@ -525,7 +525,7 @@ flgFALSE:
                 Enable.Chart.Ichart = True
         End Select
         Enable.Chart.SWRcursor.Draw = True
-        Enable.Chart.Qcursor.Draw = True
+        Enable.Chart.Qcursor.Draw = (Zo.Im = 0.0)
         Enable.Chart.SWRcursor.Ers = Enable.Chart.SWRcursor.Ers And Csrst
         Enable.Chart.Qcursor.Ers = Enable.Chart.Qcursor.Ers And Csrst
         Enable.Chart.ImpCursorErase = Enable.Chart.ImpCursorErase And Csrst

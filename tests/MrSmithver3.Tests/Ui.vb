@@ -76,6 +76,16 @@ Friend Module Ui
             If f IsNot MainForm AndAlso f.Visible AndAlso Not f.IsDisposed AndAlso Not Answered.Contains(f) Then dialog = f
         Next
         If dialog Is Nothing OrElse TypeOf dialog Is Opening Then Exit Sub
+        If TypeOf dialog Is ThreadExceptionDialog Then
+            ' An exception that no handler caught: the step fails with its text.
+            Failure = "unhandled exception:"
+            For Each c As Control In dialog.Controls
+                Failure &= " " & c.Text
+            Next
+            Answered.Add(dialog)
+            dialog.DialogResult = DialogResult.Abort
+            Exit Sub
+        End If
         If dialog.GetType().Name = "MessageBoxForm" Then
             Dim text As FieldInfo = dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
             Messages.Add(CStr(text.GetValue(dialog)))
@@ -114,12 +124,15 @@ Friend Module Ui
 
     ''' <summary>Runs a step on the UI thread; every queued answer must be used by its end.</summary>
     Friend Sub Run(act As Action)
-        Failure = Nothing
         MainForm.Invoke(act)
         MainForm.Invoke(New Action(AddressOf Application.DoEvents))
         Dim left As Integer = Answers.Count
         Answers.Clear()
-        If Failure IsNot Nothing Then Throw New Xunit.Sdk.XunitException(Failure)
+        If Failure IsNot Nothing Then
+            Dim f As String = Failure
+            Failure = Nothing
+            Throw New Xunit.Sdk.XunitException(f)
+        End If
         If left > 0 Then Throw New Xunit.Sdk.XunitException(left & " dialog answer(s) not used")
         If Not MainForm.Enabled Then Throw New Xunit.Sdk.XunitException("a dialog left the main window disabled")
     End Sub
