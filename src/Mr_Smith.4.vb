@@ -127,7 +127,7 @@ Partial Public Class Mr_Smith
 
         If CursorOperation Then
             Input(1, Mr_Smith_common.LastCsrTable)
-            For i = 0 To Mr_Smith_common.LastCsrTable - 1
+            For i = 0 To Mr_Smith_common.LastCsrTable
                 For j = 0 To 128
                     Input(1, Mr_Smith_common.CsrTable(i, j).Re)
                     ' Each table row ends with a lone 9999. It is stored as the row's end mark,
@@ -340,18 +340,19 @@ FILE_ERROR:
         Write(1, Mr_Smith_common.CsrRec(LastCrs).Operand.Im)
         Write(1, Mr_Smith_common.CsrRec(LastCrs).Operand.Re)
         WriteLine(1, Mr_Smith_common.CsrRec(LastCrs).Operation)
+        If Mr_Smith_common.CsrRec(LastCrs).Operation = Operate.CsrSetOverLay Then ExistCursorOperation = True
         'カーソルテーブルを書き込み
         If ExistCursorOperation Then
             WriteLine(1, Mr_Smith_common.LastCsrTable)
-            For i = 0 To Mr_Smith_common.LastCsrTable - 1
+            For i = 0 To Mr_Smith_common.LastCsrTable
                 j = 0
-                ' At most 129 pairs (j from 0 to 128) are written per row, and the 9999 end mark
-                ' is appended after them.
+                ' At most 128 pairs (j from 0 to 127) are written per row, and the 9999 end mark
+                ' is appended after them, so LoadMkrSmt always meets the end mark of a row.
                 Do While Mr_Smith_common.CsrTable(i, j).Re <> 9999
                     Write(1, Mr_Smith_common.CsrTable(i, j).Re)
                     WriteLine(1, Mr_Smith_common.CsrTable(i, j).Im)
                     j = j + 1
-                    If j > 128 Then
+                    If j > 127 Then
                         Exit Do
                     End If
                 Loop

@@ -127,9 +127,9 @@ Partial Public Class Mr_Smith
                     End If
                 Loop
                 ' Math.Round rounds halves to even. For example, 201 points gives 100.5, which
-                ' rounds to 100, so Active_frq is 101. 5 points gives 2.5, which rounds to 2, so
-                ' Active_frq is 3.
-                Active_frq = Math.Round(pntCsv / 2) + 1
+                ' rounds to 100, the middle point. 5 points gives 2.5, which rounds to 2, and 1
+                ' point gives 0, so Active_frq stays below the point count.
+                Active_frq = Math.Round(pntCsv / 2)
                 Sys.StartFrq = Mkr(0, 0).frq
                 ' The stop frequency is read from the last declared slot, not from the last row
                 ' read.

@@ -72,6 +72,8 @@ Friend Module Ui
     ''' <summary>Answers the newest open dialog with the next queued answer.</summary>
     Private Sub AnswerDialog()
         Dim dialog As Form = Nothing
+        ' Common dialogs show the same form again, so a form counts as answered only while shown.
+        Answered.RemoveWhere(Function(f) Not f.Visible OrElse f.IsDisposed)
         For Each f As Form In Application.OpenForms
             If f IsNot MainForm AndAlso f.Visible AndAlso Not f.IsDisposed AndAlso Not Answered.Contains(f) Then dialog = f
         Next
@@ -128,6 +130,7 @@ Friend Module Ui
         MainForm.Invoke(New Action(AddressOf Application.DoEvents))
         Dim left As Integer = Answers.Count
         Answers.Clear()
+        Answered.Clear()
         If Failure IsNot Nothing Then
             Dim f As String = Failure
             Failure = Nothing
@@ -146,6 +149,39 @@ Friend Module Ui
     Friend Sub Enter(box As TextBox, text As String)
         box.Text = text
         Raise(box, "OnLeave", EventArgs.Empty)
+    End Sub
+
+    ''' <summary>Answers a file dialog by typing the full path as File name and pressing Open or Save.</summary>
+    Friend Sub AnswerFile(path As String)
+        Answer(Of Form)(Sub(d)
+                            Dim name As ComboBox = Nothing, ok As Button = Nothing
+                            For Each c As Control In d.Controls
+                                If c.GetType() Is GetType(ComboBox) Then name = DirectCast(c, ComboBox)
+                                If c.Text = "Open" OrElse c.Text = "Save" Then ok = DirectCast(c, Button)
+                            Next
+                            name.Text = path
+                            ok.PerformClick()
+                        End Sub)
+    End Sub
+
+    ''' <summary>Answers a colour dialog by clicking the base colour square of that colour and OK.</summary>
+    Friend Sub AnswerColor(color As Drawing.Color)
+        Answer(Of Form)(Sub(d)
+                            For Each c As Control In d.Controls
+                                If c.GetType().Name = "BaseColorControl" Then
+                                    For Each square As Control In c.Controls
+                                        Dim p As PropertyInfo = square.GetType().GetProperty("InternalColor", BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance)
+                                        If p IsNot Nothing AndAlso CType(p.GetValue(square), Drawing.Color).ToArgb() = color.ToArgb() Then
+                                            Raise(square, "OnClick", EventArgs.Empty)
+                                            Exit For
+                                        End If
+                                    Next
+                                End If
+                            Next
+                            For Each c As Control In d.Controls
+                                If c.Text = "OK" Then DirectCast(c, Button).PerformClick()
+                            Next
+                        End Sub)
     End Sub
 
     ''' <summary>File > New with the given conditions: one frequency, or a sweep of points.</summary>
