@@ -894,6 +894,7 @@ Partial Public Class Mr_Smith
         If Scrn.LocX < 0 Then '初期設定時のWindowの表示位置とサイズ設定
             StartPosition = FormStartPosition.CenterScreen
         Else
+            StartPosition = FormStartPosition.Manual
             Location = Pt
         End If
         ' The position actually used is read back, so the centered case is recorded too.

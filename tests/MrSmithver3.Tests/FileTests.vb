@@ -10,10 +10,11 @@ Public Class FileTests
         Return p
     End Function
 
-    ''' <summary>File > Import > Marker list, in the format that the menu item names.</summary>
-    Friend Shared Sub ImportMarkers(item As MenuItem, file As String)
+    ''' <summary>File > Import > Marker list, in the format that the menu item names; a failing import ends in a message.</summary>
+    Friend Shared Sub ImportMarkers(item As MenuItem, file As String, Optional failing As Boolean = False)
         If Not MkrSave Then Ui.Answer(DialogResult.No)
         Ui.AnswerFile(file)
+        If failing Then Ui.Answer(DialogResult.OK)
         Ui.Run(Sub() item.PerformClick())
         Ui.Pump(200)
     End Sub

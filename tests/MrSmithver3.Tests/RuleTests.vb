@@ -1,3 +1,5 @@
+Imports System.IO
+
 ''' <summary>The rules the chart and marker jobs rest on: units, conversions and table bounds.</summary>
 Public Class RuleTests
     Private ReadOnly u As New UTL1
@@ -138,5 +140,91 @@ Public Class RuleTests
         Ui.Run(Sub() m.EraseCircleR.PerformClick())
         Assert.Equal(127, LastCursor)
         Assert.True(Enable.Circle.ConstR)
+    End Sub
+
+    <Fact>
+    Public Sub BadMarkerCsvFilesAndDamagedSmtFilesGiveTheFileAccessMessageAndLoadNothing()
+        Dim m As Mr_Smith = Ui.Main
+        Ui.NewJob()
+        Dim title As String = m.Text
+        Dim bad() As String = {
+            FileTests.Csv("count0.csv", "0", "50,0", "1000000000,50,0"),
+            FileTests.Csv("count2001.csv", "2001", "50,0", "1000000000,50,0"),
+            FileTests.Csv("zo.csv", "1", "-50,0", "1000000000,50,0"),
+            FileTests.Csv("frq.csv", "2", "50,0", "1000000000,50,0", "-1,50,0"),
+            FileTests.Csv("rows.csv", "1", "50,0", "1000000000,50,0", "2000000000,50,0")}
+        For Each f As String In bad
+            Ui.Messages.Clear()
+            FileTests.ImportMarkers(m.InportZ, f, True)
+            Assert.Equal("ファイルアクセスに失敗しました", Assert.Single(Ui.Messages))
+            Assert.Equal(title, m.Text)
+        Next
+        Dim smt As String = Path.Combine(Ui.Folder, "cut.smt")
+        FileTests.MakeJob()
+        FileTests.SaveAs(smt)
+        File.WriteAllText(smt, File.ReadAllText(smt).Substring(0, 200))
+        Ui.NewJob()
+        Ui.Messages.Clear()
+        Ui.AnswerFile(smt)
+        Ui.Answer(DialogResult.OK)
+        Ui.Run(Sub() m.LoadMkrListFromFile.PerformClick())
+        Assert.Equal("ファイルアクセスに失敗しました", Assert.Single(Ui.Messages))
+        Assert.EndsWith(" [新規]", m.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ConditionDialogKeepsEntriesValidAndOffersOkOnlyForValidConditions()
+        Dim m As Mr_Smith = Ui.Main
+        Ui.NewJob()
+        Dim okFor As New Collections.Generic.List(Of Boolean)
+        Dim texts As New Collections.Generic.List(Of String)
+        Ui.Answer(Of SetCondition)(
+            Sub(d)
+                d.FrqSweepMode.Checked = True
+                Ui.Enter(d.PointFrq, "1")
+                okFor.Add(d.OK_button.Enabled)
+                Ui.Enter(d.PointFrq, "4")
+                okFor.Add(d.OK_button.Enabled)
+                texts.Add(Trim(d.PointFrq.Text))
+                Ui.Enter(d.ZoReal, "-5") : texts.Add(d.ZoReal.Text)
+                Ui.Enter(d.Ep, "0") : texts.Add(d.Ep.Text)
+                Ui.Enter(d.StaFrq, "0") : texts.Add(d.StaFrq.Text)
+                Ui.Enter(d.StpFrq, "2G") : Ui.Enter(d.StaFrq, "3G") : texts.Add(d.StaFrq.Text)
+                Ui.Enter(d.FrqWidth, "0")
+                okFor.Add(d.FrqSweepMode.Checked)
+                d.Cansel_Button.PerformClick()
+            End Sub)
+        Ui.Run(Sub() m.ChgCondition.PerformClick())
+        Assert.Equal(New Boolean() {False, True, False}, okFor)
+        Assert.Equal(New String() {"5", "50 ", "1", "1 ", "2G"}, texts)
+        Assert.False(Sys.FrqSweep)
+    End Sub
+
+    <Fact>
+    Public Sub SettingsFileKeepsEveryValueInOrderAndAMissingFileLoadsNothing()
+        Ui.Run(Sub()
+                   Dim c As New Mr_Smith_common
+                   Dim keep As ChartScreen = Scrn, keepSys As ChartSystem = Sys, keepZo As COMPLEX = Mr_Smith_common.Zo
+                   Scrn.LocX = 12 : Scrn.LocY = 34 : Scrn.Width = 700 : Scrn.Height = 500 : Scrn.ChartWidth = 501 : Scrn.ChartHeight = 445
+                   Sys.ChartType = 2 : Sys.CenterFrq = 3 : Sys.StartFrq = 2 : Sys.StopFrq = 4 : Sys.Point = 5 : Sys.FrqSweep = True
+                   Mr_Smith_common.Zo.Re = 75 : Mr_Smith_common.Zo.Im = -5 : Ep = 2.5 : WindowsStateValue = True
+                   Plot_Graph.color51 = Drawing.Color.Red
+                   Assert.True(c.SaveParametar())
+                   Scrn = Nothing : Sys = Nothing : Mr_Smith_common.Zo = Nothing : Ep = 0 : WindowsStateValue = False
+                   Plot_Graph.color51 = Drawing.Color.Black
+                   Assert.True(c.LoadParametar())
+                   Assert.Equal(New Integer() {12, 34, 700, 500, 501, 445}, New Integer() {Scrn.LocX, Scrn.LocY, Scrn.Width, Scrn.Height, Scrn.ChartWidth, Scrn.ChartHeight})
+                   Assert.Equal(New Double() {2, 3, 2, 4, 5}, New Double() {Sys.ChartType, Sys.CenterFrq, Sys.StartFrq, Sys.StopFrq, Sys.Point})
+                   Assert.True(Sys.FrqSweep)
+                   Assert.Equal(75, Mr_Smith_common.Zo.Re)
+                   Assert.Equal(-5, Mr_Smith_common.Zo.Im)
+                   Assert.Equal(2.5, Ep)
+                   Assert.True(WindowsStateValue)
+                   Assert.Equal(Drawing.Color.Red.ToArgb(), Plot_Graph.color51.ToArgb())
+                   File.Delete("Mr_Smith.ini")
+                   Assert.False(c.LoadParametar())
+                   Scrn = keep : Sys = keepSys : Mr_Smith_common.Zo = keepZo : Ep = 1 : WindowsStateValue = False
+                   Plot_Graph.color51 = Drawing.Color.Black
+               End Sub)
     End Sub
 End Class

@@ -104,7 +104,15 @@ Friend Module Ui
         Answered.Add(dialog)
         ' Posted rather than run here, so the timer can tick again and answer the dialogs it opens.
         Dim act As Action(Of Form) = Answers.Dequeue()
-        dialog.BeginInvoke(New Action(Sub() act(dialog)))
+        dialog.BeginInvoke(New Action(Sub()
+                                          Try
+                                              act(dialog)
+                                          Catch ex As Exception
+                                              ' A failed answer fails the step and ends its dialog.
+                                              Failure = ex.Message
+                                              If dialog.Visible Then dialog.DialogResult = DialogResult.Cancel
+                                          End Try
+                                      End Sub))
     End Sub
 
     ''' <summary>Queues the answer to the next dialog, which must be a T.</summary>
