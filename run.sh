@@ -4,5 +4,6 @@
 set -e
 cd "$(dirname "$0")"
 dotnet build src/MrSmithver3.vbproj -c Release
+sh stubs/printer.sh
 cd src/bin/Release/net48
 MONO_IOMAP=all exec mono MrSmithver3.exe

@@ -971,8 +971,12 @@ PrintError:
 
         On Error GoTo PreviewError
 
+        ' Mono's preview leaves its preview controller on the document, and Print would only
+        ' preview again, so the document's own controller is put back afterwards.
+        Dim Controller As Printing.PrintController = PrintDocument1.PrintController
         PrintPreviewDialog1.Document = PrintDocument1
         PrintPreviewDialog1.ShowDialog()
+        PrintDocument1.PrintController = Controller
 
         Exit Sub
 
