@@ -6,12 +6,6 @@ Imports System.Linq
 Public Class PrintTests
     Private ReadOnly m As Mr_Smith = Ui.Main
 
-    Private Shared Sub ClickOk(d As Form)
-        For Each c As Control In d.Controls
-            If c.Text = "OK" Then DirectCast(c, Button).PerformClick()
-        Next
-    End Sub
-
     <Fact>
     Public Sub PageSetupPreviewAndPrintWriteTheChartPageWithItsMarkerList()
         Ui.NewJob()
@@ -20,7 +14,7 @@ Public Class PrintTests
         Dim setup As String = ""
         Ui.Answer(Of Form)(Sub(d)
                                setup = d.Text
-                               ClickOk(d)
+                               Ui.Press(d, "OK")
                            End Sub)
         Ui.Run(Sub() m.PageSetup.PerformClick())
         Assert.Equal("Page Setup", setup)
@@ -36,7 +30,7 @@ Public Class PrintTests
         Assert.Equal(0, PrintPageCount)
         Dim pdfs As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
         Dim before As Date = Now.AddSeconds(-1)
-        Ui.Answer(Of Form)(AddressOf ClickOk)
+        Ui.Answer(Of Form)(Sub(d) Ui.Press(d, "OK"))
         Ui.Run(Sub() m.HardCopy.PerformClick())
         Dim pdf As FileInfo = Nothing
         For i As Integer = 1 To 60

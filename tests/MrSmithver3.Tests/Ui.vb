@@ -186,10 +186,15 @@ Friend Module Ui
                                     Next
                                 End If
                             Next
-                            For Each c As Control In d.Controls
-                                If c.Text = "OK" Then DirectCast(c, Button).PerformClick()
-                            Next
+                            Press(d, "OK")
                         End Sub)
+    End Sub
+
+    ''' <summary>Presses the button of a dialog that has that text.</summary>
+    Friend Sub Press(d As Form, text As String)
+        For Each c As Control In d.Controls
+            If c.Text = text Then DirectCast(c, Button).PerformClick()
+        Next
     End Sub
 
     ''' <summary>File > New with the given conditions: one frequency, or a sweep of points.</summary>
