@@ -162,13 +162,14 @@ Friend Module Ui
     ''' <summary>Answers a file dialog by typing the full path as File name and pressing Open or Save.</summary>
     Friend Sub AnswerFile(path As String)
         Answer(Of Form)(Sub(d)
-                            Dim name As ComboBox = Nothing, ok As Button = Nothing
+                            Dim name As ComboBox = Nothing
                             For Each c As Control In d.Controls
                                 If c.GetType() Is GetType(ComboBox) Then name = DirectCast(c, ComboBox)
-                                If c.Text = "Open" OrElse c.Text = "Save" Then ok = DirectCast(c, Button)
                             Next
                             name.Text = path
-                            ok.PerformClick()
+                            ' An open dialog has Open and a save dialog Save, never both.
+                            Press(d, "Open")
+                            Press(d, "Save")
                         End Sub)
     End Sub
 
