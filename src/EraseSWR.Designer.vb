@@ -60,7 +60,6 @@ Partial Class EraseSWR
         Me.SWRCircleList.Name = "SWRCircleList"
         Me.SWRCircleList.SelectionMode = System.Windows.Forms.SelectionMode.MultiExtended
         Me.SWRCircleList.Size = New System.Drawing.Size(73, 64)
-        Me.SWRCircleList.Sorted = True
         Me.SWRCircleList.TabIndex = 1
         '
         'EraseSWR

@@ -109,8 +109,8 @@ Public Class EraseSWR
                         Case 21 ' ユーザーデファインド
                             SWRCircleList.Items.Add(CsrKeep.OperandTxt)
                         Case Else
-                            ' Str adds a leading sign space, and the list sorts as text, so " 10"
-                            ' comes before " 2".
+                            ' Str adds a leading sign space. The list keeps this order, so the
+                            ' k-th item is the record in ListUpIndex(k).
                             SWRCircleList.Items.Add(Str(CsrKeep.Operand.Re))
                     End Select
                     ListUpIndex(csrord) = i

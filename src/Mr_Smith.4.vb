@@ -462,7 +462,7 @@ FILE_ERROR:
         End If
         Write(1, "frequency")
         If Mr_Smith_common.Sys.FrqSweep Then
-            For j = 0 To LastFrq - 1
+            For j = 0 To LastMkr - 1
                 Write(1, "R", "X")
             Next
             WriteLine(1, "R", "X")

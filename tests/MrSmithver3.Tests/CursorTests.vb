@@ -67,7 +67,7 @@ Public Class CursorTests
     Public Sub SwrCursorDrawAddsEachNewValueOnceAndEraseRemovesTheChosenOne()
         Ui.NewJob()
         Ui.Answer(Of SetSWR)(Sub(d)
-                                 For Each v As String In New String() {"2", "3", "3"}
+                                 For Each v As String In New String() {"3", "2", "2"}
                                      d.SWRValue.Text = v
                                      d.SetButton.PerformClick()
                                  Next
@@ -75,19 +75,20 @@ Public Class CursorTests
                              End Sub)
         Ui.Run(Sub() m.DrawSWRCircle.PerformClick())
         Assert.Equal(1, LastCursor)
-        Assert.Equal(3, CsrRec(1).Operand.Re)
+        Assert.Equal(2, CsrRec(1).Operand.Re)
         Assert.Equal(255, CsrRec(1).MkrNum)
         Assert.True(Enable.Chart.SWRcursor.Ers)
-        Dim listed As Integer
+        Dim listed As Integer, left As String = Nothing
         Ui.Answer(Of EraseSWR)(Sub(d)
                                    listed = d.SWRCircleList.Items.Count
                                    d.SWRCircleList.SetSelected(d.SWRCircleList.Items.IndexOf(" 2"), True)
                                    d.EraseButton.PerformClick()
+                                   left = String.Join(",", d.SWRCircleList.Items.Cast(Of String)())
                                    d.ExitButton.PerformClick()
                                End Sub)
         Ui.Run(Sub() m.EraseSWRCircle.PerformClick())
         Assert.Equal(2, listed)
-        Assert.Equal(0, LastCursor)
+        Assert.Equal(" 3", left)
         Assert.Equal(CsrSWR, CsrRec(0).Operation)
         Assert.Equal(3, CsrRec(0).Operand.Re)
     End Sub

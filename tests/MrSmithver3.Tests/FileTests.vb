@@ -135,6 +135,8 @@ Public Class FileTests
         Ui.Run(Sub() m.SaveMkrForFile.PerformClick())
         Assert.True(MkrSave)
         Assert.Contains("#TRUE#", File.ReadAllText(smt))
+        ' Four markers over three frequency points.
+        Ui.AddMarker("50", "50")
         Dim txt As String = Path.Combine(Ui.Folder, "save.txt"), csvFile As String = Path.Combine(Ui.Folder, "save.csv")
         SaveAs(txt)
         SaveAs(csvFile)
@@ -144,9 +146,10 @@ Public Class FileTests
         Assert.Equal(Mkr(0, 0).Re, Val(Split(t(4), ",")(1)), 9)
         Assert.Equal(Mkr(2, 0).Im, Val(Split(t(4), ",")(6)), 9)
         Dim c() As String = File.ReadAllLines(csvFile)
-        Assert.Equal("""Marker"",0,"""",1,"""",2", c(2))
+        Assert.Equal("""Marker"",0,"""",1,"""",2,"""",3", c(2))
+        Assert.Equal("""frequency"",""R"",""X"",""R"",""X"",""R"",""X"",""R"",""X""", c(3))
         Dim row() As Double = Array.ConvertAll(Split(c(4), ","), Function(v) Val(v))
-        Assert.Equal(New Double() {500000000, 25, 10, 25, 25.708, 50, 0}, row, New Tolerance())
+        Assert.Equal(New Double() {500000000, 25, 10, 25, 25.708, 50, 0, 50, 50}, row, New Tolerance())
     End Sub
 
     <Fact>
