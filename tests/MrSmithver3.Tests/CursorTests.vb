@@ -1,4 +1,5 @@
 ''' <summary>Cursor menu circles, chart types and the SWR and Q cursors of the Chart menu.</summary>
+<Collection("Ui")>
 Public Class CursorTests
     Private ReadOnly m As Mr_Smith = Ui.Main
 

@@ -1,4 +1,5 @@
 ''' <summary>Every dialog gives the main window back however it ends (Ui.Run checks it after each step).</summary>
+<Collection("Ui")>
 Public Class DialogTests
     Private ReadOnly m As Mr_Smith = Ui.Main
 

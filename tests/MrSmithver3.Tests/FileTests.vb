@@ -1,6 +1,7 @@
 Imports System.IO
 
 ''' <summary>File menu: import of marker lists and cursors, New, Save, Save as and Open.</summary>
+<Collection("Ui")>
 Public Class FileTests
     Private ReadOnly m As Mr_Smith = Ui.Main
 

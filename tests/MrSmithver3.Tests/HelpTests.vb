@@ -3,6 +3,7 @@ Imports System.IO
 Imports System.Linq
 
 ''' <summary>Help > contents and Help > about.</summary>
+<Collection("Ui")>
 Public Class HelpTests
     Private ReadOnly m As Mr_Smith = Ui.Main
 

@@ -1,4 +1,5 @@
 ''' <summary>Mouse readout, chart click and the Marker menu, type panel and lists.</summary>
+<Collection("Ui")>
 Public Class MarkerTests
     Private ReadOnly m As Mr_Smith = Ui.Main
     Private ReadOnly u As New UTL1

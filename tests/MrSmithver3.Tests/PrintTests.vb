@@ -3,6 +3,7 @@ Imports System.IO
 Imports System.Linq
 
 ''' <summary>File > Page setup, Print preview and Print, to the PDF printer that stubs/printer.sh sets up.</summary>
+<Collection("Ui")>
 Public Class PrintTests
     Private ReadOnly m As Mr_Smith = Ui.Main
 

@@ -1,4 +1,5 @@
 ''' <summary>Rotate menu: series and parallel elements, complex elements and connected lines.</summary>
+<Collection("Ui")>
 Public Class RotateTests
     Private ReadOnly m As Mr_Smith = Ui.Main
 

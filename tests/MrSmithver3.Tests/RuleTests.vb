@@ -1,6 +1,7 @@
 Imports System.IO
 
 ''' <summary>The rules the chart and marker jobs rest on: units, conversions and table bounds.</summary>
+<Collection("Ui")>
 Public Class RuleTests
     Private ReadOnly u As New UTL1
 

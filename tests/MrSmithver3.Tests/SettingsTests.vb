@@ -3,6 +3,7 @@ Imports System.Diagnostics
 Imports System.IO
 
 ''' <summary>Tool > Settings, File > Exit and Mr_Smith.ini.</summary>
+<Collection("Ui")>
 Public Class SettingsTests
     Private ReadOnly m As Mr_Smith = Ui.Main
 

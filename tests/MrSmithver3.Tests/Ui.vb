@@ -18,6 +18,8 @@ Friend Module Ui
     Private ReadOnly Answered As New HashSet(Of Form)
     Private MainForm As Mr_Smith
     Private Failure As String
+    Private UiThread As Thread
+    Private Ticker As Windows.Forms.Timer
 
     ''' <summary>The main form, after the splash and the condition dialog of the start.</summary>
     Friend ReadOnly Property Main As Mr_Smith
@@ -34,10 +36,10 @@ Friend Module Ui
         Directory.CreateDirectory(Folder)
         Directory.SetCurrentDirectory(Folder)
         Answer(Of SetCondition)(Sub(d) d.OK_button.PerformClick())
-        Dim t As New Thread(
+        UiThread = New Thread(
             Sub()
-                Dim ticker As New Windows.Forms.Timer With {.Interval = 50}
-                AddHandler ticker.Tick,
+                Ticker = New Windows.Forms.Timer With {.Interval = 50}
+                AddHandler Ticker.Tick,
                     Sub()
                         If MainForm Is Nothing Then
                             For Each f As Form In Application.OpenForms
@@ -46,14 +48,34 @@ Friend Module Ui
                         End If
                         AnswerDialog()
                     End Sub
-                ticker.Start()
+                Ticker.Start()
                 Global.Mr_Smith_ver3.My.MyApplication.Main(New String() {})
             End Sub)
-        t.SetApartmentState(ApartmentState.STA)
-        t.IsBackground = True
-        t.Start()
+        UiThread.SetApartmentState(ApartmentState.STA)
+        UiThread.IsBackground = True
+        UiThread.Start()
         If Not shown.WaitOne(60000) Then Throw New TimeoutException("the main window did not show")
         Pump(500)
+    End Sub
+
+    ''' <summary>
+    ''' Ends the started program before the test host shuts down: on its UI thread the forms are
+    ''' closed and disposed and the message loop ends, and the UI thread is waited for. The main
+    ''' form is only disposed, because closing it runs the program's exit path, whose End would
+    ''' end the host.
+    ''' </summary>
+    Friend Sub Quit()
+        If MainForm Is Nothing Then Exit Sub
+        MainForm.Invoke(New Action(
+            Sub()
+                Ticker.Dispose()
+                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                    If f IsNot MainForm Then f.Close()
+                    f.Dispose()
+                Next
+                Application.ExitThread()
+            End Sub))
+        If Not UiThread.Join(30000) Then Throw New TimeoutException("the program did not end")
     End Sub
 
     ''' <summary>Lets the UI thread handle its timers and paints for the given time.</summary>
@@ -234,3 +256,16 @@ Friend Module Ui
         mk.LoadMarker(f, n, 0, Z.Re, Z.Im)
     End Function
 End Module
+
+''' <summary>Every test runs in this collection, whose end ends the program that the tests started.</summary>
+<CollectionDefinition("Ui")>
+Public Class UiCollection
+    Implements ICollectionFixture(Of UiProgram)
+End Class
+
+Public Class UiProgram
+    Implements IDisposable
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Ui.Quit()
+    End Sub
+End Class
