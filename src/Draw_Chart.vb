@@ -183,7 +183,9 @@ Friend Class Draw_Chart
         If Scrn.Init Then
             ' The steps run in a fixed order: clear, grid, cursor circles, markers, then the
             ' rotation overlay. Each layer is painted over the ones before it.
-            SmithChart.CreateGraphics.Clear(Color.White)
+            Using g As Graphics = SmithChart.CreateGraphics
+                g.Clear(Color.White)
+            End Using
             DrawChart()
             ' Cursors are drawn only when the first cursor record has an operation. Later records
             ' are not checked on their own.

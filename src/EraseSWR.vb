@@ -166,7 +166,10 @@ Public Class EraseSWR
                 End If
             Else
                 ' 穴があった場合（穴の末端を探す。次のレコードから穴が埋められる）
+                ' A hole in the last slot is dropped from the count, except in slot 0, where
+                ' Operation 0 already means no cursor.
                 If LastCursor <= CsrIndex Then
+                    If CsrIndex > 0 Then LastCursor = LastCursor - 1
                     Exit Do
                 End If
                 For i = CsrIndex + 1 To LastCursor

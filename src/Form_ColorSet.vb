@@ -30,10 +30,10 @@ Public Class Form_ColorSet
     '----------------------------------------------------------------------------------------------------------------------------
     Private Sub CHG_Zchart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
          Handles CHG_Zchart.Click
-        ' The picker is seeded from the applied colour in Plot_Graph, not from the staged color21.
-        ColorDialog1.Color = Plot_Graph.color21 ' 初期値はパラメータ設定値
+        ' The picker is seeded from the staged color21, which starts as the applied colour.
+        ColorDialog1.Color = color21 ' 初期値はパラメータ設定値
         ' The dialog result is not checked. Cancelling the picker leaves Color at the seed, so
-        ' color21 falls back to the applied colour.
+        ' color21 keeps the earlier pick.
         ColorDialog1.ShowDialog()
         color21 = ColorDialog1.Color
         Call SetColorPanel()                    ' パラメータパネル色設定
@@ -41,7 +41,7 @@ Public Class Form_ColorSet
     '----------------------------------------------------------------------------------------------------------------------------
     Private Sub CHG_Ychart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
          Handles CHG_Ychart.Click
-        ColorDialog1.Color = Plot_Graph.color22 ' 初期値はパラメータ設定値
+        ColorDialog1.Color = color22 ' 初期値はパラメータ設定値
         ColorDialog1.ShowDialog()
         color22 = ColorDialog1.Color
         Call SetColorPanel()                    ' パラメータパネル色設定
@@ -49,7 +49,7 @@ Public Class Form_ColorSet
     '----------------------------------------------------------------------------------------------------------------------------
     Private Sub GHG_RXGB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
          Handles GHG_RXGB.Click
-        ColorDialog1.Color = Plot_Graph.color31 ' 初期値はパラメータ設定値
+        ColorDialog1.Color = color31 ' 初期値はパラメータ設定値
         ColorDialog1.ShowDialog()
         color31 = ColorDialog1.Color
         Call SetColorPanel()                    ' パラメータパネル色設定
@@ -57,7 +57,7 @@ Public Class Form_ColorSet
     '----------------------------------------------------------------------------------------------------------------------------
     Private Sub CHG_Conj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
          Handles CHG_Conj.Click
-        ColorDialog1.Color = Plot_Graph.color32 ' 初期値はパラメータ設定値
+        ColorDialog1.Color = color32 ' 初期値はパラメータ設定値
         ColorDialog1.ShowDialog()
         color32 = ColorDialog1.Color
         Call SetColorPanel()                    ' パラメータパネル色設定
@@ -65,7 +65,7 @@ Public Class Form_ColorSet
     '----------------------------------------------------------------------------------------------------------------------------
     Private Sub CHG_SWRCsr_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
     Handles CHG_SWRCsr.Click
-        ColorDialog1.Color = Plot_Graph.color41 ' 初期値はパラメータ設定値
+        ColorDialog1.Color = color41 ' 初期値はパラメータ設定値
         ColorDialog1.ShowDialog()
         color41 = ColorDialog1.Color
         Call SetColorPanel()                    ' パラメータパネル色設定
@@ -73,7 +73,7 @@ Public Class Form_ColorSet
     '----------------------------------------------------------------------------------------------------------------------------
     Private Sub CHG_QCsr_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
          Handles CHG_QCsr.Click
-        ColorDialog1.Color = Plot_Graph.color42 ' 初期値はパラメータ設定値
+        ColorDialog1.Color = color42 ' 初期値はパラメータ設定値
         ColorDialog1.ShowDialog()
         color42 = ColorDialog1.Color
         Call SetColorPanel()                    ' パラメータパネル色設定
@@ -81,7 +81,7 @@ Public Class Form_ColorSet
     '----------------------------------------------------------------------------------------------------------------------------
     Private Sub CHG_ImpCsr_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
          Handles CHG_ImpCsr.Click
-        ColorDialog1.Color = Plot_Graph.color43 ' 初期値はパラメータ設定値
+        ColorDialog1.Color = color43 ' 初期値はパラメータ設定値
         ColorDialog1.ShowDialog()
         color43 = ColorDialog1.Color
         Call SetColorPanel()                    ' パラメータパネル色設定
@@ -89,7 +89,7 @@ Public Class Form_ColorSet
     '----------------------------------------------------------------------------------------------------------------------------
     Private Sub CHG_FrqLocus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
          Handles CHG_FrqLocus.Click
-        ColorDialog1.Color = Plot_Graph.color51 ' 初期値はパラメータ設定値
+        ColorDialog1.Color = color51 ' 初期値はパラメータ設定値
         ColorDialog1.ShowDialog()
         color51 = ColorDialog1.Color
         Call SetColorPanel()                    ' パラメータパネル色設定
@@ -117,7 +117,7 @@ Public Class Form_ColorSet
     End Sub
     '----------------------------------------------------------------------------------------------------------------------------
     Private Sub CHG_FreqMkr_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CHG_FreqMkr.Click
-        ColorDialog1.Color = Plot_Graph.color52 ' 初期値はパラメータ設定値
+        ColorDialog1.Color = color52 ' 初期値はパラメータ設定値
         ColorDialog1.ShowDialog()
         color52 = ColorDialog1.Color
         Call SetColorPanel()                    ' パラメータパネル色設定

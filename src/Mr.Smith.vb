@@ -182,7 +182,7 @@ Partial Public Class Mr_Smith
 
 		Msg = "マーカー " & Str(ActiveMarker) & " を削除します"
 		' Cancel is the default button, so pressing Enter does not delete the marker.
-		Style = vbOKCancel + vbCritical + vbQuestion + vbDefaultButton2
+		Style = vbOKCancel + vbCritical + vbDefaultButton2
 		Title = Text
 
 		Resp = MsgBox(Msg, Style, Title)
@@ -240,7 +240,9 @@ Partial Public Class Mr_Smith
         End If
 
 
-        SmithChart.CreateGraphics().Clear(System.Drawing.Color.White)
+        Using g As Graphics = SmithChart.CreateGraphics()
+            g.Clear(System.Drawing.Color.White)
+        End Using
 
 
         MaskRedraw = False
@@ -313,12 +315,13 @@ Partial Public Class Mr_Smith
         MarkerList.Visible = True
         MarkerType.Visible = True
 
-        ' A new line is added only when LastMarker is past the end of the list.
+        ' A new line is added only when LastMarker is past the end of the list. Otherwise the
+        ' existing line is replaced.
         If MarkerList.Items.Count <= LastMarker Then
             MarkerList.Items.Add(Disp)
         Else
             MarkerList.SelectedIndex = LastMarker
-            MarkerList.SelectedItem = Disp
+            MarkerList.Items(LastMarker) = Disp
         End If
 
         MarkerList.SelectedIndex = LastMarker
@@ -569,11 +572,13 @@ Partial Public Class Mr_Smith
 		Dim GM As New Mr_Smith_common
 		Dim i As Integer
 		Dim lastMakerBuffer As Integer
+		Dim activeMarkerBuffer As Integer
 
 		lastMakerBuffer = LastMarker
+		activeMarkerBuffer = ActiveMarker
         ' MaskFrqLocusRedraw is held True while the list is rebuilt. Clearing the list and setting
         ' SelectedIndex raise SelectedIndexChanged, and that handler must not redraw the chart for
-        ' each change.
+        ' each change. Clearing sets ActiveMarker to -1, so the active marker is kept aside.
         MaskFrqLocusRedraw = True
 
         If MkrSetSts.Clear = False Then
@@ -592,7 +597,7 @@ Partial Public Class Mr_Smith
 				MarkerList.Items.Add(GM.GenMkrDisplayText(i))
 			Next i
 
-            MarkerList.SelectedIndex = ActiveMarker
+            MarkerList.SelectedIndex = activeMarkerBuffer
 			SetMkrTypeGroupBox()
 		Else
 			Markers.Visible = False
@@ -654,6 +659,7 @@ Partial Public Class Mr_Smith
 
                 Case 4
                     SelectSmarker.Enabled = True
+                    SelectSmarker.Checked = True
 
                 Case 3
                     SelectGmarker.Checked = True

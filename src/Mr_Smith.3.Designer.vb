@@ -250,7 +250,7 @@ Partial Public Class Mr_Smith
         'All_End
         '
         Me.All_End.Index = 11
-        Me.All_End.Shortcut = System.Windows.Forms.Shortcut.CtrlC
+        Me.All_End.Shortcut = System.Windows.Forms.Shortcut.CtrlQ
         Me.All_End.Text = "終了"
         '
         'M_marker

@@ -631,14 +631,13 @@ Partial Public Class Mr_Smith
         Dim Tmp As Integer 'カーサの数
         Dim MaxC As Integer 'カーソルの最大数
 
-        ' The count is taken before the dialog, so the enable state is based on the count before
-        ' any erase.
+        ' The enable state is based on the count left after the dialog's erases.
         Tmp = LastCursor
         MaxC = 128
         SetDialogPosition() 'ダイアログの位置の計算
         OptMenu.Mode = CStr(5)
         EraseSWR.ShowDialog()
-        If Tmp >= MaxC Then
+        If LastCursor >= MaxC Then
             Call CircleDrawEnable(False)
         Else
             Call CircleDrawEnable(True)
@@ -668,6 +667,10 @@ Partial Public Class Mr_Smith
                 If LastCursor = MaxC Then
                     Call CircleDrawEnable(False)
                 End If
+            ElseIf Tmp = 0 Then
+                If CsrRec(Tmp).Operation = 6 Then
+                    Enable.Chart.Qcursor.Ers = True 'カーソルの消去ボタンを有効にする
+                End If
             End If
         End If
         Timer1.Enabled = True
@@ -685,7 +688,7 @@ Partial Public Class Mr_Smith
         SetDialogPosition() 'ダイアログの位置の計算
         OptMenu.Mode = CStr(6)
         EraseSWR.ShowDialog()
-        If Tmp >= MaxC Then
+        If LastCursor >= MaxC Then
             Call CircleDrawEnable(False)
         Else
             Call CircleDrawEnable(True)
@@ -706,7 +709,7 @@ Partial Public Class Mr_Smith
         SetDialogPosition() 'ダイアログの位置の計算
         OptMenu.Mode = CStr(21)
         EraseSWR.ShowDialog()
-        If Tmp >= MaxC Then
+        If LastCursor >= MaxC Then
             Call CircleDrawEnable(False)
         Else
             Call CircleDrawEnable(True)

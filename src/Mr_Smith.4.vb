@@ -5,6 +5,7 @@ Partial Public Class Mr_Smith
     Private Sub LoadMkrListFromFile_Click(ByVal sender As Object, ByVal e As EventArgs) Handles LoadMkrListFromFile.Click
         Dim MkrOpe As New Mr_Smith_Marker
         Dim DrvNam = CurDir()
+        Dim OldJobName As String = Mr_Smith_common.JobName
 
         ' Nothing is loaded when the user cancels or when the requested save fails, because
         ' SaveCheck then returns False.
@@ -45,6 +46,9 @@ Partial Public Class Mr_Smith
 
                     'チャート初期化
                     InitChart()
+                Else
+                    ' A file that fails to load does not become the job's file.
+                    Mr_Smith_common.JobName = OldJobName
                 End If
             End If
         End If
@@ -214,6 +218,7 @@ FILE_ERROR:
     End Sub
     Private Sub SaveMkrAsNewFile()
         Dim Ext As String
+        Dim OldJobName As String = Mr_Smith_common.JobName
 
         SaveFileDialog1.Title = "名前を付けて現在の計算結果を保存"
         SaveFileDialog1.AddExtension = True
@@ -222,14 +227,18 @@ FILE_ERROR:
         SaveFileDialog1.CheckFileExists = False
         If SaveFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             Mr_Smith_common.JobName = SaveFileDialog1.FileName
-            ' Only the last three characters of the name pick the format. Any other ending writes
-            ' nothing.
-            Ext = Microsoft.VisualBasic.Right(Mr_Smith_common.JobName, 3)
+            ' Only the last three characters of the name, in either case, pick the format. Any
+            ' other ending writes nothing and reports the failure. Only a saved .smt file becomes
+            ' the job's file; the text exports keep JobName.
+            Ext = LCase(Microsoft.VisualBasic.Right(Mr_Smith_common.JobName, 3))
             If Ext <> "smt" AndAlso Ext <> "txt" AndAlso Ext <> "csv" Then
+                Mr_Smith_common.JobName = OldJobName
+                DskErrMsg("計算結果を保存", "保存に失敗しました")
                 Exit Sub
             End If
             If Ext = "smt" Then
                 If Not SaveMkrSmt() Then
+                    Mr_Smith_common.JobName = OldJobName
                     Exit Sub
                 End If
                 ' Only the .smt format counts as saving the calculation. Text exports leave
@@ -240,10 +249,12 @@ FILE_ERROR:
             End If
             If Ext = "txt" Then
                 SaveMkrTxt()
+                Mr_Smith_common.JobName = OldJobName
                 Exit Sub
             End If
             If Ext = "csv" Then
                 SaveMkrTxtZ()
+                Mr_Smith_common.JobName = OldJobName
                 Exit Sub
             End If
         End If
@@ -383,20 +394,21 @@ FILE_ERROR:
         Write(1, "frequency[Hz]")
         ' Each frequency is followed by an empty field so it lines up over its Re/Im column pair.
         ' For example, Point = 2 gives: frequency[Hz], f0, "", f1.
+        ' Without a sweep, only the last frequency, which the rows below hold, is written.
         If Mr_Smith_common.Sys.FrqSweep Then
             For j = 0 To LastFrq - 1
                 Write(1, Mr_Smith_common.frequency(j), "")
             Next
-            WriteLine(1, Mr_Smith_common.frequency(LastFrq))
         End If
+        WriteLine(1, Mr_Smith_common.frequency(LastFrq))
         'Series Tableの書き込み
         Write(1, "Mkr No")
         If Mr_Smith_common.Sys.FrqSweep Then
             For j = 0 To LastFrq - 1
                 Write(1, "Re", "Im")
             Next
-            WriteLine(1, "Re", "Im", "operation")
         End If
+        WriteLine(1, "Re", "Im", "operation")
         ' Markers 0 to LastMkr - 1 are written here, and the last marker is written below. This
         ' way LastMarker = 0 still produces exactly one row.
         If LastMkr <> 0 Then
@@ -458,15 +470,15 @@ FILE_ERROR:
             For j = 0 To LastMkr - 1
                 Write(1, j, "")
             Next
-            WriteLine(1, LastMkr)
         End If
+        WriteLine(1, LastMkr)
         Write(1, "frequency")
-        If Mr_Smith_common.Sys.FrqSweep Then
+        If LastMkr <> 0 Then
             For j = 0 To LastMkr - 1
                 Write(1, "R", "X")
             Next
-            WriteLine(1, "R", "X")
         End If
+        WriteLine(1, "R", "X")
         ' One row per frequency, with an R and X pair per marker. Without a sweep, only the
         ' last-frequency row below is written.
         If Mr_Smith_common.Sys.FrqSweep Then

@@ -44,8 +44,8 @@ Partial Public Class Mr_Smith
 
     ''' <summary>
     ''' File layout: point count, then the real and imaginary parts of Zo, then one row per point of
-    ''' frequency and two values. Rows beyond the point count abort the import, and fewer rows are
-    ''' not rejected.
+    ''' frequency and two values. More or fewer rows than the point count abort the import, and so
+    ''' does a field that cannot be read as a number.
     ''' </summary>
     Private Function LoadMkrCsv(ByVal tp As Integer) As Boolean
         Dim frqCsv As Double
@@ -61,6 +61,7 @@ Partial Public Class Mr_Smith
 
         pntMax = MaxPoint
         ' File number 1 is also used by LoadCsrCsv, so each path here closes it before leaving.
+        On Error GoTo LoadError
         FileOpen(1, JobName, OpenMode.Input, OpenAccess.Read)
         Input(1, pntCsv)
         If val.ValChk(pntCsv, 1, pntMax + 1) Then                       '測定ポイント数
@@ -126,13 +127,15 @@ Partial Public Class Mr_Smith
                         GoTo LoadError
                     End If
                 Loop
+                If i < pntCsv Then
+                    GoTo LoadError
+                End If
                 ' Math.Round rounds halves to even. For example, 201 points gives 100.5, which
                 ' rounds to 100, the middle point. 5 points gives 2.5, which rounds to 2, and 1
                 ' point gives 0, so Active_frq stays below the point count.
                 Active_frq = Math.Round(pntCsv / 2)
                 Sys.StartFrq = Mkr(0, 0).frq
-                ' The stop frequency is read from the last declared slot, not from the last row
-                ' read.
+                ' Every declared slot has been read, so the last one holds the stop frequency.
                 Sys.StopFrq = Mkr(pntCsv - 1, 0).frq
                 ActiveMarker = 0
                 LastMarker = 0
@@ -150,6 +153,7 @@ Partial Public Class Mr_Smith
         End If
 LoadError:
         FileClose(1)
+        On Error GoTo 0
         DskErrMsg("マーカデータのインポート", "ファイルアクセスに失敗しました")
         LoadMkrCsv = False
     End Function

@@ -121,14 +121,19 @@ Public Class Mr_Smith_Marker
         '    Replace Marker Array  
         '            
         For MkrN = ActiveMarker + 1 To LastMarker
-            ' Each later slot moves down one place, closing the gap left by the deleted marker.
-            ' The top slot keeps its old contents, and the decrement below leaves it outside the
-            ' used range.
+            ' Each later slot moves down one place, closing the gap left by the deleted marker,
+            ' and an Operand that names a moved marker moves with it.
             For i = 0 To Sys.Point - 1
                 M = Mkr(i, MkrN)
+                If M.Operand > ActiveMarker And M.Operand <> 255 Then M.Operand = M.Operand - 1
                 Mkr(i, MkrN - 1) = M
             Next i
         Next MkrN
+        ' The top slot keeps its old values but is marked unset, so a marker added there later
+        ' starts unset at every point. The decrement below leaves it outside the used range.
+        For i = 0 To Sys.Point - 1
+            Mkr(i, LastMarker).Check = False
+        Next i
 
         ' When the only marker is deleted, the index would reach -1. It is held at 0, and the
         ' table is flagged clear so that later checks treat it as empty.

@@ -145,10 +145,12 @@ Public Class Mr_Smith_common
         Dim Zln1, Zln2, Zt1, Zt2, Zin, Zin2 As COMPLEX
         Dim Cal As New CalComp
         Zt1.Re = 0 : Zt1.Im = 1 : Zt2.Im = 0
-        ' Ang is β·L in units of π. Only its fractional part decides the special cases below.
-        Dim Ang As Double = UTL2_0.beta(frequency, Ep) * L / Gen.Pie
+        ' Ang is β·L in wavelengths (units of 2π). Only its fractional part decides the special
+        ' cases below.
+        Dim Ang As Double = UTL2_0.beta(frequency, Ep) * L / (2 * Gen.Pie)
         Dim Ang2 As Double = Ang - Int(Ang)
-        ' An exact fractional part of 0.25 or 0.75 uses ±1e9 for t instead of calling Tan.
+        ' An exact fractional part of 0.25 or 0.75, where Tan has its poles, uses ±1e9 for t
+        ' instead of calling Tan.
         If Ang2 = 0.25 Then
             Zt2.Re = 1.0E+09
         ElseIf Ang2 = 0.75 Then
@@ -637,9 +639,9 @@ flgFALSE:
     Public Function Xc_Bl(f As Double, c As Double) As Double
         Dim temp As Double
         ' A zero frequency or capacitance is treated as an open circuit, giving a reactance of −∞
-        ' represented by 1e99.
+        ' represented by -1e99.
         If f * c = 0.0 Then
-            Xc_Bl = 1.0E+99
+            Xc_Bl = -1.0E+99
         Else
             ' X = −1/(2π·f·C). Example: 1 GHz and 1 pF give about −159.2 Ω.
             temp = 2.0 * Gen.Pie * f * c

@@ -113,6 +113,7 @@ Class Plot_Graph
         y2 = 2 * r
 
         MyCurve.DrawEllipse(c, x1, y1, x2, y2)
+        MyCurve.Dispose()
 
     End Sub
     Friend Sub Draw_line(ByRef MainWindow As PictureBox, ByVal x1 As Double, ByVal y1 As Double, ByVal x2 As Double, ByVal y2 As Double, ByVal c As System.Drawing.Pen)
@@ -127,6 +128,7 @@ Class Plot_Graph
         dx = Mr_Smith_common.Scale.Xo + x2 * Mr_Smith_common.Scale.radius
         dy = Mr_Smith_common.Scale.Yo - y2 * Mr_Smith_common.Scale.radius
         MyCurve.DrawLine(c, sx, sy, dx, dy)   'MyGraphics1にLineを描画
+        MyCurve.Dispose()
 
     End Sub
     Friend Sub Ysmith(ByRef MainWindow As PictureBox, ByVal c As Integer)
@@ -252,7 +254,7 @@ Class Plot_Graph
         tx.YtoZ(Gstart, B, xz2, yz2)
         g = Gstart                      'gにステップ
         tx.YtoZ(g, B, xz1, yz1)         'XYの逆変換
-        For i = 0 To Dstep
+        For i = 1 To Dstep
             g = g + (Gstop - Gstart) / Dstep
             tx.YtoZ(g, B, xz2, yz2)
             LINEZ(MainWindow, xz1, yz1, xz2, yz2, c, w)
@@ -273,9 +275,12 @@ Class Plot_Graph
 
         MyCurve = MainWindow.CreateGraphics()  'PictureBoxコントロールのGraphicsオブジェクトを作成
 
+        MyCurve.Dispose()
         i.ZtoGamma(R1, X1, x11, y11)
         i.ZtoGamma(R2, X2, x22, y22)
-        Draw_line(MainWindow, x11, y11, x22, y22, Gen_Pen_Data(c, w))
+        Dim c1 As System.Drawing.Pen = Gen_Pen_Data(c, w)
+        Draw_line(MainWindow, x11, y11, x22, y22, c1)
+        c1.Dispose()
 
     End Sub
     ''' <summary>
@@ -308,6 +313,9 @@ Class Plot_Graph
                 Strmarker = Str(no) + Left(marker1.Txt, marker1.LenTxt)
         End Select
         MyCurve.DrawString(Strmarker, myFont, myBrush, x1, y1 + 4)
+        MyCurve.Dispose()
+        myFont.Dispose()
+        myBrush.Dispose()
     End Sub
 
     Friend Sub plotGM(ByRef MainWindow As PictureBox, ByVal Gx As Double, ByVal Gy As Double, ByVal c As Integer)
@@ -416,7 +424,7 @@ Class Plot_Graph
         yvstart = X
         Lextend = Rstart
 
-        For i = 0 To Dstep
+        For i = 1 To Dstep
 
             Lextend = Lextend + r
             LINEZ(MainWindow, xvstart, yvstart, Lextend, X, c, w)
@@ -438,7 +446,7 @@ Class Plot_Graph
         xvstart = R
         yvstart = Xstart
 
-        For i = 0 To 800
+        For i = 1 To 800
 
             X2 = yvstart + x
             LINEZ(MainWindow, xvstart, yvstart, R, X2, c, w)
@@ -471,7 +479,7 @@ Class Plot_Graph
 
         Ys1.Re = Ys0.Re
         Ys1.Im = Ys0.Im
-        For i = 0 To Dstep
+        For i = 1 To Dstep
             Ys1.Re = Ys1.Re + Yx
             Ys1.Im = Ys1.Im + Yy
             tx.YtoZ(Ys1.Re, Ys1.Im, R2, X2)
@@ -502,7 +510,7 @@ Class Plot_Graph
         Zs1_re = Zs0_re
         Zs1_im = Zs0_im
 
-        For i = 0 To Dstep
+        For i = 1 To Dstep
 
             Zs1_re = Zs0_re + Zx
             Zs1_im = Zs0_im + Zy
@@ -531,7 +539,7 @@ Class Plot_Graph
         tx.YtoZ(G, Bstart, R1, X1)
         R2 = R1
         X2 = X1
-        For i = 0 To 800
+        For i = 1 To 800
 
             Bstart = Bstart + Yx
             tx.YtoZ(G, Bstart, R2, X2)

@@ -123,10 +123,13 @@ Public Class Print_Graph
             Next s
         Next m
         ' The outer rim is drawn three units wide; the real axis stays at width 1.
+        pen1.Dispose()
         pen1 = Gen_Pen_Data(c, 3, e)
         Draw_Circle(0, 0, 1, pen1, e)
+        pen1.Dispose()
         pen1 = Gen_Pen_Data(c, 1, e)
         Draw_line(-1.0#, 0.0#, 1.0#, 0.0#, pen1, e)
+        pen1.Dispose()
         Mr_Smith_common.Zo.Re = Re
         Mr_Smith_common.Zo.Im = Im
     End Sub
@@ -165,10 +168,13 @@ Public Class Print_Graph
                 End Select
             Next s
         Next m
+        pen1.Dispose()
         pen1 = Gen_Pen_Data(c, 3, e)
         Draw_Circle(0, 0, 1, pen1, e)
+        pen1.Dispose()
         pen1 = Gen_Pen_Data(c, 1, e)
         Draw_line(-1.0#, 0.0#, 1.0#, 0.0#, pen1, e)
+        pen1.Dispose()
         Mr_Smith_common.Zo.Re = Re
         Mr_Smith_common.Zo.Im = Im
     End Sub
@@ -176,13 +182,13 @@ Public Class Print_Graph
         Dim sm As New Mr_Smith_common
         Dim Ls, Rs, Xs, G As Double
         Dim Rp, Xp As Double
-        ' Dstep must be nonzero. The loop runs Dstep+1 times, so the last segment ends one step
-        ' past Gstop. For example, 1 to 4 in 10 steps ends at G = 4.3.
+        ' Dstep must be nonzero. The loop runs Dstep times, so the last segment ends at Gstop.
+        ' For example, 1 to 4 in 10 steps ends at G = 4.
         Ls = (Gstop - Gstart) / Dstep
         sm.YtoZ(Gstart, B, Rp, Xp)
         G = Gstart
         sm.YtoZ(G, B, Rs, Xs)
-        For m As Integer = 0 To Dstep
+        For m As Integer = 1 To Dstep
             G = G + Ls
             sm.YtoZ(G, B, Rp, Xp)
             LINEZ(Rs, Xs, Rp, Xp, c, w, e)
@@ -199,7 +205,9 @@ Public Class Print_Graph
         Dim x0, y0, x3, y1 As Double
         sm.ZtoGamma(R1, X1, x0, y0)
         sm.ZtoGamma(R2, X2, x3, y1)
-        Draw_line(x0, y0, x3, y1, Gen_Pen_Data(c, w, e), e)
+        Dim pen1 As System.Drawing.Pen = Gen_Pen_Data(c, w, e)
+        Draw_line(x0, y0, x3, y1, pen1, e)
+        pen1.Dispose()
     End Sub
     Friend Sub markNO(ByVal X As Double, ByVal Y As Double, ByVal frq As Integer, ByVal no As Integer, ByVal TxtMode As Integer, ByVal e As PrintPageEventArgs)
         Dim mk As New Mr_Smith_common
@@ -227,6 +235,8 @@ Public Class Print_Graph
         End Select
         ' The label sits 4 units below the marker point on the page.
         e.Graphics.DrawString(txt0, font1, TXT, mx, my + 4)
+        font1.Dispose()
+        TXT.Dispose()
     End Sub
     Friend Sub plotGM(ByVal Gx As Double, ByVal Gy As Double, ByVal c As Integer, ByVal e As PrintPageEventArgs)
         Dim pen1 As System.Drawing.Pen
@@ -297,11 +307,11 @@ Public Class Print_Graph
         Dim m As Integer
         Dim Rs, Rstep, Rd, Xd As Double
         Rs = Rstart
-        ' Dstep must be nonzero. The sweep ends one step past Rstop.
+        ' Dstep must be nonzero. The sweep ends at Rstop.
         Rstep = (Rstop - Rstart) / Dstep
         Rd = Rstart
         Xd = X
-        For m = 0 To Dstep
+        For m = 1 To Dstep
             Rs = Rs + Rstep
             LINEZ(Rd, Xd, Rs, X, c, w, e)
             Rd = Rs
@@ -311,11 +321,11 @@ Public Class Print_Graph
     Friend Sub plotX(ByVal R As Double, ByVal Xstart As Double, ByVal Xstop As Double, ByVal c As Integer, ByVal w As Integer, ByVal e As PrintPageEventArgs)
         Dim m As Integer
         Dim Xs, Xstep, x0, y0 As Double
-        ' Always 800 segments, run 801 times, so the arc ends one step past Xstop.
+        ' Always 800 segments, so the arc ends at Xstop.
         Xstep = (Xstop - Xstart) / 800.0#
         x0 = R
         y0 = Xstart
-        For m = 0 To 800
+        For m = 1 To 800
             Xs = y0 + Xstep
             LINEZ(x0, y0, R, Xs, c, w, e)
             x0 = R
@@ -330,7 +340,7 @@ Public Class Print_Graph
         Dim x1, y1 As Double
         Dim x, ze As Double
         ' A straight line in the admittance plane is converted point by point, so it is drawn as
-        ' its curved image on the chart. It ends one step past Ystop.
+        ' its curved image on the chart. It ends at Ystop.
         Ls = (Ystop.Re - Ystart.Re) / Dstep
         Rs = (Ystop.Im - Ystart.Im) / Dstep
         x0 = Ystart.Re
@@ -338,7 +348,7 @@ Public Class Print_Graph
         sm.YtoZ(x0, y0, Rp, Xp)
         x1 = x0
         y1 = y0
-        For m = 0 To Dstep
+        For m = 1 To Dstep
             x1 = x1 + Ls
             y1 = y1 + Rs
             sm.YtoZ(x1, y1, x, ze)
@@ -352,14 +362,14 @@ Public Class Print_Graph
         Dim Ls, Rs As Double
         Dim x0, y0 As Double
         Dim x1, y1 As Double
-        ' A straight line in the impedance plane, ending one step past Zstop.
+        ' A straight line in the impedance plane, ending at Zstop.
         Ls = (Zstop.Re - Zstart.Re) / Dstep
         Rs = (Zstop.Im - Zstart.Im) / Dstep
         x0 = Zstart.Re
         y0 = Zstart.Im
         x1 = x0
         y1 = y0
-        For m = 0 To Dstep
+        For m = 1 To Dstep
             x1 = x0 + Ls
             y1 = y0 + Rs
             LINEZ(x0, y0, x1, y1, c, w, e)
@@ -373,13 +383,13 @@ Public Class Print_Graph
         Dim x0, y0 As Double
         Dim x1, y1 As Double
         Dim B As Double
-        ' A constant-conductance arc in 800 steps, ending one step past Bstop.
+        ' A constant-conductance arc in 800 steps, ending at Bstop.
         Ls = (Bstop - Bstart) / 800.0#
         B = Bstart
         sm.YtoZ(G, Bstart, x0, y0)
         x1 = x0
         y1 = y0
-        For m As Integer = 0 To 800
+        For m As Integer = 1 To 800
             B = B + Ls
             sm.YtoZ(G, B, x1, y1)
             LINEZ(x0, y0, x1, y1, c, w, e)

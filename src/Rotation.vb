@@ -837,8 +837,8 @@ Public Class Rotation
         Dim Util1 As New UTL1
         Dim KetaLC As Double
         Dim Tmp As Double
-        ' Zero has no logarithm, so it is given count 1 directly.
-        If Value = 0 Then
+        ' Zero and negative values have no logarithm, so they are given count 1 directly.
+        If Value <= 0 Then
             SetCountE12LC = 1
         Else
             ' Subtracting 0.5 before rounding picks the decade below the value. At an exact power
@@ -863,11 +863,16 @@ Public Class Rotation
         Dim Util1 As New UTL1
         Dim KetaLC As Double
         Dim Tmp As Double
-        KetaLC = Math.Round(Util1.Log10(Value) - 0.5)
-        Tmp = Value / (10 ^ KetaLC)
-        ' Example: 47 gives decade 1, mantissa 4.7 and index 8, so (1 + 6) × 12 + 8 = 92.
-        ' GenelateRValue turns 92 back into 47.
-        SetCountE12R = CInt((KetaLC + 6) * 12) + SetCountE12(Tmp)
+        ' As for capacitance, zero and negative values are given count 1 directly.
+        If Value <= 0 Then
+            SetCountE12R = 1
+        Else
+            KetaLC = Math.Round(Util1.Log10(Value) - 0.5)
+            Tmp = Value / (10 ^ KetaLC)
+            ' Example: 47 gives decade 1, mantissa 4.7 and index 8, so (1 + 6) × 12 + 8 = 92.
+            ' GenelateRValue turns 92 back into 47.
+            SetCountE12R = CInt((KetaLC + 6) * 12) + SetCountE12(Tmp)
+        End If
 
     End Function
 #End Region

@@ -173,9 +173,9 @@ Public Class SetCondition
             StpFrq.Enabled = True
             FrqWidth.Enabled = True
             PointFrq.Enabled = True
-            ' This raises only the box text. InputPoint keeps its old value until PointFrq is
-            ' left.
+            ' The box text and InputPoint are raised together, and OK is checked again below.
             If (Val(PointFrq.Text) < 3) Then PointFrq.Text = CStr(3)
+            InputPoint = CInt(Val(PointFrq.Text))
         Else
             FrqSweep = False
             StaFrq.Enabled = False
@@ -183,6 +183,7 @@ Public Class SetCondition
             FrqWidth.Enabled = False
             PointFrq.Enabled = False
         End If
+        OK_button.Enabled = Chk_Sys_Paramater()
     End Sub
 
     Private Sub ChgCtrFrq()
@@ -209,7 +210,7 @@ Public Class SetCondition
         Call Beep()
         Msg = "周波数とZoを変更すると、これまでの計算結果は消去されます" ' 表示するメッセージを定義します。
         ' vbDefaultButton2 makes Cancel the default, so pressing Enter does not erase results.
-        Style = vbOKCancel Or vbCritical Or vbDefaultButton2 Or vbQuestion   ' ボタンの定義
+        Style = vbOKCancel Or vbCritical Or vbDefaultButton2   ' ボタンの定義
         Title = Me.Text
         Response = MsgBox(Msg, Style, Title)   ' メッセージを表示します。
         ' Any answer other than vbOK keeps the current conditions.
@@ -248,12 +249,12 @@ Public Class SetCondition
             Call Beep()
             InputCenterFrq = 1.0#
         End If
-        ' Example: center 10 with span 40 gives start -10. That is replaced by start 1, span 20,
-        ' stop 21.
+        ' Example: center 10 with span 40 gives start -10. That is replaced by start 1, span 18,
+        ' stop 19, so the center stays midway.
         InputStartFrq = InputCenterFrq - InputSpan / 2.0#
         If InputStartFrq <= 0.0# Then
             InputStartFrq = 1.0#
-            InputSpan = InputCenterFrq * 2.0#
+            InputSpan = (InputCenterFrq - InputStartFrq) * 2.0#
         End If
         InputStopFrq = InputStartFrq + InputSpan
         CtrFrq.Text = UTL1.GMK(InputCenterFrq)
@@ -394,7 +395,7 @@ Public Class SetCondition
         InputStartFrq = InputCenterFrq - InputSpan / 2.0#
         If InputStartFrq <= 0.0# Then
             InputStartFrq = 1.0#
-            InputCenterFrq = InputSpan / 2.0#
+            InputCenterFrq = InputStartFrq + InputSpan / 2.0#
         End If
         InputStopFrq = InputStartFrq + InputSpan
         StaFrq.Text = UTL1.GMK(InputStartFrq)

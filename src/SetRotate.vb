@@ -305,7 +305,7 @@ Public Class SetRotate
                 Call InitScrollE12LC()
                 Call InitRotateFormSC()
             Case CSL
-                Call InitScrollE12R()
+                Call InitScrollE12LC()
                 Call InitRotateFormSL()
             Case CSR
                 Call InitScrollE12R()

@@ -295,14 +295,15 @@ Public Class SetRotate3
                     sbValue3 = 0
                     e.NewValue = 0
                 End If
-            ' In degree mode the bar spans -1000..1000, but the angle is held to -180..180. Both
-            ' ends are mapped back through InvScroll so the thumb stays at the limit.
+            ' In degree mode the bar spans -1000..1000, but the angle is held to -180..180. The
+            ' angle is set to the limit, and the limit is mapped back through InvScroll so the
+            ' thumb stays there.
             Case ModeDegree
                 If sbValue3 < -180 Then
-                    sbValue3 = mr_smith1.InvScroll(-180, VScroll2.Maximum, VScroll2.Minimum)
+                    sbValue3 = -180
                     e.NewValue = mr_smith1.InvScroll(-180, VScroll2.Maximum, VScroll2.Minimum)
                 ElseIf sbValue3 > 180 Then
-                    sbValue3 = mr_smith1.InvScroll(180, VScroll2.Maximum, VScroll2.Minimum)
+                    sbValue3 = 180
                     e.NewValue = mr_smith1.InvScroll(180, VScroll2.Maximum, VScroll2.Minimum)
                 End If
 

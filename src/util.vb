@@ -180,14 +180,18 @@ Friend Class UTL1
         Su = SPdel(Su)
         If Su = "" Then Su = "0"
         ' The last character is left out of this scan because the Select below reads it as a
-        ' prefix letter.
+        ' prefix letter. A minus sign is taken as the first character only, and any other
+        ' character ends the scan with S False.
         For I = 1 To (Len(Su) - 1)
             T = Mid(Su, I, 1)
             Select Case T
                 Case "0" To "9", "."
                     S = True
                 Case Else
-                    S = False
+                    If I > 1 Or T <> "-" Then
+                        S = False
+                        Exit For
+                    End If
             End Select
         Next I
         If S = True Then

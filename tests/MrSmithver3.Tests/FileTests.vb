@@ -141,6 +141,8 @@ Public Class FileTests
         Dim txt As String = Path.Combine(Ui.Folder, "save.txt"), csvFile As String = Path.Combine(Ui.Folder, "save.csv")
         SaveAs(txt)
         SaveAs(csvFile)
+        ' The exports leave the job's file as it was.
+        Assert.Equal(smt, JobName)
         Dim t() As String = File.ReadAllLines(txt)
         Assert.Equal("""Z0="",50,0,""[ohm]""", t(0))
         Assert.StartsWith("""frequency[Hz]"",500000000,"""",1000000000,"""",1500000000", t(2))
@@ -151,6 +153,13 @@ Public Class FileTests
         Assert.Equal("""frequency"",""R"",""X"",""R"",""X"",""R"",""X"",""R"",""X""", c(3))
         Dim row() As Double = Array.ConvertAll(Split(c(4), ","), Function(v) Val(v))
         Assert.Equal(New Double() {500000000, 25, 10, 25, 25.708, 50, 0, 50, 50}, row, New Tolerance())
+        ' Without a sweep, each header line ends before the data row.
+        Ui.NewJob()
+        Ui.AddMarker("50", "0")
+        SaveAs(Path.Combine(Ui.Folder, "single.txt"))
+        SaveAs(Path.Combine(Ui.Folder, "single.csv"))
+        Assert.Equal("""Mkr No"",""Re"",""Im"",""operation""", File.ReadAllLines(Path.Combine(Ui.Folder, "single.txt"))(3))
+        Assert.Equal("""frequency"",""R"",""X""", File.ReadAllLines(Path.Combine(Ui.Folder, "single.csv"))(3))
     End Sub
 
     <Fact>

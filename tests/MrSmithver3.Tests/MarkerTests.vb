@@ -125,6 +125,9 @@ Public Class MarkerTests
         Assert.Equal(1, LastMarker)
         Assert.Equal(30, Ui.Z(1).Re, 6)
         Assert.Equal(2, m.MarkerList.Items.Count)
+        ' The moved marker names its new slot, and the freed top slot is unset.
+        Assert.Equal(1, Mkr(0, 1).Operand)
+        Assert.False(Mkr(0, 2).Check)
         ' The Delete key does the same for the active marker.
         Ui.Answer(DialogResult.OK)
         Ui.Run(Sub()

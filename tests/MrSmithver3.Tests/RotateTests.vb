@@ -78,6 +78,13 @@ Public Class RotateTests
         Assert.Equal(0.06, Y(2).Re, 9)
         Assert.Equal(0, Y(2).Im, 9)
         Assert.Equal(0, Mkr(0, 2).Operand)
+        ' A resistance of 0 is taken too.
+        Ui.Answer(Of SetRotate)(Sub(d)
+                                    d.ElementValue.Text = "0"
+                                    d.SetButton.PerformClick()
+                                    d.CanselButton.PerformClick()
+                                End Sub)
+        Ui.Run(Sub() m.Rotate_SR.PerformClick())
     End Sub
 
     <Fact>
@@ -132,6 +139,15 @@ Public Class RotateTests
         Next
         ' A quarter wavelength is 50 steps of 1/200 λ, shown mirrored on the bar.
         Assert.Equal(-50, scroll)
+        ' Scrolling past -180 degrees stops at -180.
+        Dim shown As String = ""
+        Ui.Answer(Of SetRotate3)(Sub(d)
+                                     Ui.Raise(d.VScroll2, "OnScroll", New ScrollEventArgs(ScrollEventType.SmallIncrement, 200))
+                                     shown = d.ElementValueLn.Text
+                                     d.CanselButton.PerformClick()
+                                 End Sub)
+        Ui.Run(Sub() m.Rotate_Line_P.PerformClick())
+        Assert.Equal("-180", Trim(shown))
         Assert.Equal(opConnTL_d, Mkr(0, 3).Operation)
         Assert.Equal("[50Ω/90deg]", Mkr(0, 3).Txt)
     End Sub

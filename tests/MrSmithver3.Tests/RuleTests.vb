@@ -17,6 +17,8 @@ Public Class RuleTests
         Assert.Equal(-25.0, u.KMG("-25"))
         Assert.Equal(0.0, u.KMG(""))
         Assert.Equal(0.0, u.KMG("x5"))
+        Assert.Equal(0.0, u.KMG("x55"))
+        Assert.Equal(-5.0, u.KMG("-5"))
     End Sub
 
     <Fact>
@@ -66,7 +68,7 @@ Public Class RuleTests
                    Assert.Equal(0, r, 9)
                    Assert.Equal(0.5, x, 9)
                    Assert.Equal(-159.155, c.Xc_Bl(1000000000.0, 0.000000000001), 3)
-                   Assert.Equal(1.0E+99, c.Xc_Bl(0, 0.000000000001))
+                   Assert.Equal(-1.0E+99, c.Xc_Bl(0, 0.000000000001))
                    Assert.Equal(6.2832, c.Xl_Bc(1000000000.0, 0.000000001), 4)
                    ' A line of its own impedance leaves the load as it is.
                    Dim z As COMPLEX, zl As COMPLEX, zex As COMPLEX
@@ -153,7 +155,8 @@ Public Class RuleTests
             FileTests.Csv("count2001.csv", "2001", "50,0", "1000000000,50,0"),
             FileTests.Csv("zo.csv", "1", "-50,0", "1000000000,50,0"),
             FileTests.Csv("frq.csv", "2", "50,0", "1000000000,50,0", "-1,50,0"),
-            FileTests.Csv("rows.csv", "1", "50,0", "1000000000,50,0", "2000000000,50,0")}
+            FileTests.Csv("rows.csv", "1", "50,0", "1000000000,50,0", "2000000000,50,0"),
+            FileTests.Csv("text.csv", "1", "50,0", "1G,50,0")}
         For Each f As String In bad
             Ui.Messages.Clear()
             FileTests.ImportMarkers(m.InportZ, f, True)
@@ -171,6 +174,7 @@ Public Class RuleTests
         Ui.Run(Sub() m.LoadMkrListFromFile.PerformClick())
         Assert.Equal("ファイルアクセスに失敗しました", Assert.Single(Ui.Messages))
         Assert.EndsWith(" [新規]", m.Text)
+        Assert.Equal("new", JobName)
     End Sub
 
     <Fact>

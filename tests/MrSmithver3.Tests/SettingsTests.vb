@@ -46,6 +46,16 @@ Public Class SettingsTests
         Assert.EndsWith(" [新規]", m.Text)
         Assert.Equal(5, m.frequency.Items.Count)
         Assert.False(m.DrawQcursor.Enabled)
+        ' Switching a single frequency to a sweep offers 3 points, which OK takes.
+        Ui.NewJob()
+        Ui.Answer(Of SetCondition)(Sub(d)
+                                       d.FrqSweepMode.Checked = True
+                                       d.OK_button.PerformClick()
+                                       If d.Visible Then d.Cansel_Button.PerformClick()
+                                   End Sub)
+        Ui.Answer(DialogResult.OK)
+        Ui.Run(Sub() m.ChangeCondition.PerformClick())
+        Assert.Equal(3, Sys.Point)
     End Sub
 
     <Fact>
@@ -110,6 +120,9 @@ Public Class SettingsTests
     Public Sub ExitAndClosingAskToSaveUnsavedWorkAndCancelKeepsTheProgram()
         Ui.NewJob()
         Ui.AddMarker("25", "0")
+        ' Ctrl+C is no menu shortcut, so it does not start Exit.
+        Dim key As Reflection.MethodInfo = GetType(Form).GetMethod("ProcessCmdKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Ui.Run(Sub() Assert.False(CBool(key.Invoke(m, New Object() {New Message(), Keys.Control Or Keys.C}))))
         Ui.Messages.Clear()
         Ui.Answer(DialogResult.Cancel)
         Ui.Run(Sub() m.All_End.PerformClick())
@@ -126,7 +139,7 @@ Public Class SettingsTests
         "cd ""$1"" && mono ""$2"" & p=$!" & vbLf &
         "w() { for i in $(seq 80); do id=$(xwininfo -root -children | grep ""$1"" | awk '{print $1}'); [ -n ""$id"" ] && break; sleep 0.5; done; sleep 1; }" & vbLf &
         "w 'Z0'; xdotool key --window $id Return" & vbLf &
-        "w 'Mr.Smith \['; xdotool key --window $id ctrl+c" & vbLf &
+        "w 'Mr.Smith \['; xdotool key --window $id ctrl+q" & vbLf &
         "wait $p" & vbLf
 
     <Fact>
