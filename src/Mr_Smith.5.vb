@@ -8,6 +8,7 @@ Partial Public Class Mr_Smith
         Dim MkrV As New Mr_Smith_Marker
         Dim cmn As New Mr_Smith_common
         Dim CurPath As String
+        Dim OldJobName As String = JobName
 
         CurPath = CurDir()
         ' The marker and circle tables are cleared as soon as the user confirms, before the file
@@ -34,6 +35,9 @@ Partial Public Class Mr_Smith
                     Scrn.Init = True                '20190602　元旦！
                     MaskRedraw = False
                     InitChart()
+                Else
+                    ' A file that fails to import does not become the job's file.
+                    JobName = OldJobName
                 End If
             End If
         End If
@@ -161,6 +165,7 @@ LoadError:
     Private Sub ImportCsrMain(ByVal tp As Integer)
         Dim i As Integer
         Dim cnt As Integer
+        Dim OldJobName As String = JobName
         '20171026 2D
         If LastCursor < 128 Then
             OpenFileDialog1.Title = "ユーザ定義カーソルのインポート"
@@ -201,6 +206,8 @@ LoadError:
                         LastCsrTable = LastCsrTable - 1
                     End If
                 End If
+                ' The cursor file is read through JobName only, and the job keeps its own file.
+                JobName = OldJobName
             End If
         Else
             '20131105

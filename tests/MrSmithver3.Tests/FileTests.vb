@@ -63,6 +63,8 @@ Public Class FileTests
             Assert.Equal(255, CsrRec(i).MkrNum)
             Assert.EndsWith(Path.GetFileName(files(i)), CsrRec(i).OperandTxt)
         Next
+        ' The job keeps its own file name.
+        Assert.Equal("new", JobName)
         Dim row As Integer = CInt(CsrRec(0).Operand.Re)
         Assert.Equal(0.5, CsrTable(row, 1).Im, 9)
         Assert.Equal(-0.5, CsrTable(row, 2).Re, 9)

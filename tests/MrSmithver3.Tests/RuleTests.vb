@@ -162,6 +162,7 @@ Public Class RuleTests
             FileTests.ImportMarkers(m.InportZ, f, True)
             Assert.Equal("ファイルアクセスに失敗しました", Assert.Single(Ui.Messages))
             Assert.Equal(title, m.Text)
+            Assert.Equal("new", JobName)
         Next
         Dim smt As String = Path.Combine(Ui.Folder, "cut.smt")
         FileTests.MakeJob()
