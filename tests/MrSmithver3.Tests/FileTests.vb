@@ -143,7 +143,16 @@ Public Class FileTests
         Dim txt As String = Path.Combine(Ui.Folder, "save.txt"), csvFile As String = Path.Combine(Ui.Folder, "save.csv")
         SaveAs(txt)
         SaveAs(csvFile)
-        ' The exports leave the job's file as it was.
+        ' The exports leave the job's file as it was. The ending picks the format in either case,
+        ' and any other ending saves nothing and says so.
+        Assert.Equal(smt, JobName)
+        SaveAs(Path.Combine(Ui.Folder, "upper.TXT"))
+        Assert.StartsWith("""Z0=""", File.ReadAllText(Path.Combine(Ui.Folder, "upper.TXT")))
+        Ui.Messages.Clear()
+        Ui.AnswerFile(Path.Combine(Ui.Folder, "save.dat"))
+        Ui.Answer(DialogResult.OK)
+        Ui.Run(Sub() m.SaveMkrForFileAsNewName.PerformClick())
+        Assert.Equal("保存に失敗しました", Assert.Single(Ui.Messages))
         Assert.Equal(smt, JobName)
         Dim t() As String = File.ReadAllLines(txt)
         Assert.Equal("""Z0="",50,0,""[ohm]""", t(0))
