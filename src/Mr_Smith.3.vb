@@ -628,11 +628,9 @@ Partial Public Class Mr_Smith
     Private Sub EraseSWRCircle_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles EraseSWRCircle.Click
         Dim EraseSWR As New EraseSWR
         Dim Chart As New Draw_Chart
-        Dim Tmp As Integer 'カーサの数
         Dim MaxC As Integer 'カーソルの最大数
 
         ' The enable state is based on the count left after the dialog's erases.
-        Tmp = LastCursor
         MaxC = 128
         SetDialogPosition() 'ダイアログの位置の計算
         OptMenu.Mode = CStr(5)
@@ -680,10 +678,8 @@ Partial Public Class Mr_Smith
     Private Sub EraseQcursor_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles EraseQcursor.Click
         Dim EraseSWR As New EraseSWR
         Dim Chart As New Draw_Chart
-        Dim Tmp As Integer 'カーサの数
         Dim MaxC As Integer 'カーソルの最大数
 
-        Tmp = LastCursor
         MaxC = 128
         SetDialogPosition() 'ダイアログの位置の計算
         OptMenu.Mode = CStr(6)
@@ -701,10 +697,8 @@ Partial Public Class Mr_Smith
     Private Sub EraseImportCsr_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles EraseImportCsr.Click
         Dim EraseSWR As New EraseSWR
         Dim Chart As New Draw_Chart
-        Dim Tmp As Integer 'カーサの数
         Dim MaxC As Integer 'カーソルの最大数
 
-        Tmp = LastCursor
         MaxC = 128
         SetDialogPosition() 'ダイアログの位置の計算
         OptMenu.Mode = CStr(21)
