@@ -1,4 +1,4 @@
-'Print_Chart と Mr_Smith.4 が使う操作コードの列挙
+'Print_Chart と Mr_Smith.Files が使う操作コードの列挙
 Friend Module MainModule
     'チャートの種別 (Sys.ChartType)
     Friend Enum ChartKind
