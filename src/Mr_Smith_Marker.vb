@@ -286,37 +286,37 @@ Public Class Mr_Smith_Marker
         Select Case Tp
             Case 0
                 cParam.ZtoGamma(Re, Im, _Re, _Im)
-                Mr_Smith_common.Mkr(CInt(frq), LastMarker).Norm = False
+                Mr_Smith_common.Mkr(frq, LastMarker).Norm = False
             Case 1
                 cParam.YtoZ(Re, Im, zRe, zIm)
                 cParam.ZtoGamma(zRe, zIm, _Re, _Im)
-                Mr_Smith_common.Mkr(CInt(frq), LastMarker).Norm = False
+                Mr_Smith_common.Mkr(frq, LastMarker).Norm = False
             Case 2
                 cParam.XY(Re, Im, _Re, _Im)
-                Mr_Smith_common.Mkr(CInt(frq), LastMarker).Norm = False
+                Mr_Smith_common.Mkr(frq, LastMarker).Norm = False
             Case 3
                 _Re = Re
                 _Im = Im
-                Mr_Smith_common.Mkr(CInt(frq), LastMarker).Norm = False
+                Mr_Smith_common.Mkr(frq, LastMarker).Norm = False
             Case 4
                 Work = cParam.SWRtoGamma(Re)
                 cParam.XY(Work, Im, _Re, _Im)
-                Mr_Smith_common.Mkr(CInt(frq), LastMarker).Norm = False
+                Mr_Smith_common.Mkr(frq, LastMarker).Norm = False
         End Select
 
-        Mr_Smith_common.Mkr(CInt(frq), LastMarker).Re = _Re
-        Mr_Smith_common.Mkr(CInt(frq), LastMarker).Im = _Im
-        Mr_Smith_common.Mkr(CInt(frq), LastMarker).Tp = Tp
-        Mr_Smith_common.Mkr(CInt(frq), LastMarker).Txt = Txt
-        Mr_Smith_common.Mkr(CInt(frq), LastMarker).LenTxt = Len(Txt)
-        Mr_Smith_common.Mkr(CInt(frq), LastMarker).Operation = Operate      ' Operation
+        Mr_Smith_common.Mkr(frq, LastMarker).Re = _Re
+        Mr_Smith_common.Mkr(frq, LastMarker).Im = _Im
+        Mr_Smith_common.Mkr(frq, LastMarker).Tp = Tp
+        Mr_Smith_common.Mkr(frq, LastMarker).Txt = Txt
+        Mr_Smith_common.Mkr(frq, LastMarker).LenTxt = Len(Txt)
+        Mr_Smith_common.Mkr(frq, LastMarker).Operation = Operate      ' Operation
         ' Operand records ActiveMarker, not the slot written. DeleteMarker finds dependants
         ' through this field.
-        Mr_Smith_common.Mkr(CInt(frq), LastMarker).Operand = ActiveMarker      ' Marker Number
-        Mr_Smith_common.Mkr(CInt(frq), LastMarker).OpeParam = OpeParam  
+        Mr_Smith_common.Mkr(frq, LastMarker).Operand = ActiveMarker      ' Marker Number
+        Mr_Smith_common.Mkr(frq, LastMarker).OpeParam = OpeParam  
         ' Setting Check and clearing MkrSetSts.Clear together lets ChkAllFrqMkrSetting start
         ' checking the table.
-        Mr_Smith_common.Mkr(CInt(frq), LastMarker).Check = True
+        Mr_Smith_common.Mkr(frq, LastMarker).Check = True
 
         ' Set Marker Operation 
         MkrSetSts.Clear = False
@@ -344,35 +344,35 @@ Public Class Mr_Smith_Marker
         Select Case Tp
             Case 0
                 cParam.ZtoGamma(Re, Im, _Re, _Im)
-                Mr_Smith_common.Mkr(CInt(frq), ActiveMarker).Norm = False
+                Mr_Smith_common.Mkr(frq, ActiveMarker).Norm = False
             Case 1
                 cParam.YtoZ(Re, Im, zRe, zIm)
                 cParam.ZtoGamma(zRe, zIm, _Re, _Im)
-                Mr_Smith_common.Mkr(CInt(frq), ActiveMarker).Norm = False
+                Mr_Smith_common.Mkr(frq, ActiveMarker).Norm = False
             Case 2
                 cParam.XY(Re, Im, _Re, _Im)
-                Mr_Smith_common.Mkr(CInt(frq), ActiveMarker).Norm = False
+                Mr_Smith_common.Mkr(frq, ActiveMarker).Norm = False
             Case 3
                 _Re = Re
                 _Im = Im
-                Mr_Smith_common.Mkr(CInt(frq), ActiveMarker).Norm = False
+                Mr_Smith_common.Mkr(frq, ActiveMarker).Norm = False
             Case 4
                 Work = cParam.SWRtoGamma(Re)
                 cParam.XY(Work, Im, _Re, _Im)
-                Mr_Smith_common.Mkr(CInt(frq), ActiveMarker).Norm = False
+                Mr_Smith_common.Mkr(frq, ActiveMarker).Norm = False
         End Select
 
         ' Same as SaveMarker, but writes into the ActiveMarker slot instead of the LastMarker
         ' slot.
-        Mr_Smith_common.Mkr(CInt(frq), ActiveMarker).Re = _Re
-        Mr_Smith_common.Mkr(CInt(frq), ActiveMarker).Im = _Im
-        Mr_Smith_common.Mkr(CInt(frq), ActiveMarker).Tp = Tp
-        Mr_Smith_common.Mkr(CInt(frq), ActiveMarker).Txt = Txt
-        Mr_Smith_common.Mkr(CInt(frq), ActiveMarker).LenTxt = Len(Txt)
-        Mr_Smith_common.Mkr(CInt(frq), ActiveMarker).Operation = Operate      ' Operation
-        Mr_Smith_common.Mkr(CInt(frq), ActiveMarker).Operand = ActiveMarker      ' Marker Number
-        Mr_Smith_common.Mkr(CInt(frq), ActiveMarker).OpeParam = OpeParam
-        Mr_Smith_common.Mkr(CInt(frq), ActiveMarker).Check = True
+        Mr_Smith_common.Mkr(frq, ActiveMarker).Re = _Re
+        Mr_Smith_common.Mkr(frq, ActiveMarker).Im = _Im
+        Mr_Smith_common.Mkr(frq, ActiveMarker).Tp = Tp
+        Mr_Smith_common.Mkr(frq, ActiveMarker).Txt = Txt
+        Mr_Smith_common.Mkr(frq, ActiveMarker).LenTxt = Len(Txt)
+        Mr_Smith_common.Mkr(frq, ActiveMarker).Operation = Operate      ' Operation
+        Mr_Smith_common.Mkr(frq, ActiveMarker).Operand = ActiveMarker      ' Marker Number
+        Mr_Smith_common.Mkr(frq, ActiveMarker).OpeParam = OpeParam
+        Mr_Smith_common.Mkr(frq, ActiveMarker).Check = True
 
         ' Set Marker Operation 
         MkrSetSts.Clear = False
@@ -394,7 +394,6 @@ Public Class Mr_Smith_Marker
         Dim cParam As New Mr_Smith_common
         Dim _Re As Double
         Dim _Im As Double
-        Dim Work As Double
         Dim zRe As Double
         Dim zIm As Double
         Dim Cmp As COMPLEX

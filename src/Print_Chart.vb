@@ -68,14 +68,10 @@ Public Class Print_Chart
         Dim PrnGraph As New Print_Graph
 
         Dim rmin As Double, rmax As Double, xmin As Double, xmax As Double
-        Dim Rs As Double, Xs As Double, Rp As Double
+        Dim Rs As Double, Xs As Double
         Dim Gp As Double, Bp As Double
 
 
-        Dim Gamma As COMPLEX
-        Dim CurGamma As COMPLEX
-        Dim Admit As COMPLEX
-        Dim CurAdmit As COMPLEX
         Dim Impedance As COMPLEX
         Dim CurImpedance As COMPLEX
 
@@ -157,7 +153,7 @@ Public Class Print_Chart
     Friend Sub markZ(ByVal R As Double, ByVal X As Double, ByVal c As Integer, ByVal e As PrintPageEventArgs)
         Dim u As New Mr_Smith_common
         Dim pg As New Print_Graph
-        Dim G As Double, B As Double, Z As Double, dPhase As Double
+        Dim G As Double, B As Double
 
         u.ZtoGamma(R, X, G, B)
         Dim ci As Integer
@@ -239,17 +235,11 @@ Public Class Print_Chart
 
         Dim MkrStatus As Integer
 
-
-        Dim Gamma As COMPLEX
-        Dim Zin As COMPLEX       '  ラインを進んだポイント
-        Dim Zl As Double
-
         Dim L0 As Double         '  ライン長(electric)
         Dim Lam0 As Double       '  frq.FN上でのlamda
         Dim Frq1 As Double       '  frq.FN
 
         Dim PhaseL As Double
-        Dim LineLength As Double
 
 
         MkrStatus = 0
@@ -296,17 +286,8 @@ Public Class Print_Chart
 
         Dim MkrStatus As Integer
 
-
-        Dim Gamma As COMPLEX
-        Dim Zin As COMPLEX       '  ラインを進んだポイント
-
         Dim L As Double          '  ラインのスタブ長の位相(deg)
-        Dim Lam0 As Double       '  frq.FN上でのlamda
         Dim Frq1 As Double       '  frq.FN
-
-        Dim PhaseL As Double
-        Dim LineLength As Double
-
 
         MkrStatus = 0
 
@@ -343,16 +324,10 @@ Public Class Print_Chart
 
         Dim MkrStatus As Integer
 
-
-        Dim Gamma As COMPLEX
-        Dim Zin As COMPLEX       '  ラインを進んだポイント
-        Dim Zl As Double
-
         Dim L0 As Double         '  ライン長(electric)
         Dim Lam0 As Double       '  frq.FN上でのlamda
         Dim Frq1 As Double       '  frq.FN
 
-        Dim PhaseL As Double
         Dim LineLength As Double
 
 
@@ -391,17 +366,12 @@ Public Class Print_Chart
 
     Friend Sub TraceMarker(ByVal e As PrintPageEventArgs)
         Dim Mkr As New Mr_Smith_Marker
-        Dim Zp As COMPLEX
-        Dim Zs As COMPLEX
         Dim i As Integer
-        Dim f As Integer
-        Dim MkrType As Integer
 
         Dim R As Double, X As Double
 
         Dim LastPtr As Integer
         Dim fn As Integer
-        Dim C As Integer
 
         LastPtr = LastMarker
         fn = Active_frq
@@ -524,9 +494,6 @@ Public Class Print_Chart
         Dim MkrStatus As Integer
         Dim R As Double, X As Double
 
-        Dim Gamma As COMPLEX
-
-
         MkrStatus = 1
 
         If Mn > 0 Then
@@ -635,7 +602,6 @@ Public Class Print_Chart
     '
     '***************************************************************************
     Friend Function GenActMarkerString() As String
-        Dim CurMkrTxt As String
 
         Dim Mkr As New Mr_Smith_Marker
         Dim Obj As New Mr_Smith_common
@@ -644,14 +610,12 @@ Public Class Print_Chart
         Dim sb As New System.Text.StringBuilder
 
         Dim i As Integer
-        Dim PlateCPt As Integer
         Dim fn As Integer
         Dim EndPt As Double
         Dim Start_Pt As Double
 
         Dim lx As Integer
         Dim LastIndex As Integer
-        Dim Xl As Integer
 
         fn = Active_frq
         EndPt = Sys.StopFrq

@@ -174,7 +174,7 @@ Public Class SetCondition
             FrqWidth.Enabled = True
             PointFrq.Enabled = True
             ' The box text and InputPoint are raised together, and OK is checked again below.
-            If (Val(PointFrq.Text) < 3) Then PointFrq.Text = CStr(3)
+            If (Val(PointFrq.Text) < 3) Then PointFrq.Text = "3"
             InputPoint = CInt(Val(PointFrq.Text))
         Else
             FrqSweep = False

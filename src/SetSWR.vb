@@ -8,12 +8,12 @@ Public Class SetSWR
             Case 5
                 Me.Text = "Constant SWR circle"
                 SWRValueTitle.Text = "SWR value"
-                SWRValue.Text = CStr(1.0)
+                SWRValue.Text = "1"
                 InitScrollSWR()
             Case 6
                 Me.Text = "Constant Q factor line"
                 SWRValueTitle.Text = "Q factor"
-                SWRValue.Text = CStr(1.0)
+                SWRValue.Text = "1"
                 InitScrollSWR()
         End Select
 
