@@ -11,11 +11,11 @@ Friend Class Draw_Chart
         ' Each DrawChart routine also writes Sys.ChartType, so calling one directly switches the
         ' mode. The second grid drawn lies on top.
         Select Case Sys.ChartType
-            Case 0
+            Case chZ
                 DrawChartZ()
-            Case 1
+            Case chY
                 DrawChartY()
-            Case 2
+            Case chI
                 DrawChartI()
         End Select
     End Sub
@@ -26,7 +26,7 @@ Friend Class Draw_Chart
             .Ysmith(SmithChart, 22)
             .Zsmith(SmithChart, 21)
         End With
-        Sys.ChartType = 2
+        Sys.ChartType = chI
 
     End Sub
 
@@ -36,7 +36,7 @@ Friend Class Draw_Chart
             .Zsmith(SmithChart, 15)
             .Ysmith(SmithChart, 22)
         End With
-        Sys.ChartType = 1
+        Sys.ChartType = chY
 
     End Sub
 
@@ -46,7 +46,7 @@ Friend Class Draw_Chart
             .Ysmith(SmithChart, 15)
             .Zsmith(SmithChart, 21)
         End With
-        Sys.ChartType = 0
+        Sys.ChartType = chZ
 
     End Sub
 
@@ -67,26 +67,26 @@ Friend Class Draw_Chart
 
             For i = 0 To LastCursor
                 Select Case CsrRec(i).Operation
-                    Case 1
-                        MkrSub.LoadMarker(Active_frq, CsrRec(i).MkrNum, 0, Ro, Co)
+                    Case CsrConstR
+                        MkrSub.LoadMarker(Active_frq, CsrRec(i).MkrNum, mkZ, Ro, Co)
                         .plotX(SmithChart, Ro, Re1, Re1_, 31, 1)
                         Enable.Circle.EraseCsr.EraseR = True
-                    Case 2
-                        MkrSub.LoadMarker(Active_frq, CsrRec(i).MkrNum, 1, Ro, Co)
+                    Case CsrConstG
+                        MkrSub.LoadMarker(Active_frq, CsrRec(i).MkrNum, mkY, Ro, Co)
                         .plotB(SmithChart, Ro, Im1, Im1_, 31, 1)
                         Enable.Circle.EraseCsr.EraseG = True
-                    Case 3
-                        MkrSub.LoadMarker(Active_frq, CsrRec(i).MkrNum, 0, Ro, Co)
+                    Case CsrConstX
+                        MkrSub.LoadMarker(Active_frq, CsrRec(i).MkrNum, mkZ, Ro, Co)
                         .plotR(SmithChart, 0, Re1_, Co, 400, 31, 1)
                         Enable.Circle.EraseCsr.EraseX = True
-                    Case 4
-                        MkrSub.LoadMarker(Active_frq, CsrRec(i).MkrNum, 1, Ro, Co)
+                    Case CsrConstB
+                        MkrSub.LoadMarker(Active_frq, CsrRec(i).MkrNum, mkY, Ro, Co)
                         .plotG(SmithChart, 0, Im1_, Co, 400, 31, 1)
                         Enable.Circle.EraseCsr.EraseB = True
-                    Case 7
+                    Case CsrConj
                         ' The conjugate cursor reads the stored point with Im negated. Without a
                         ' sweep, only frequency index 0 is used.
-                        MkrSub.LoadMarker(0, CsrRec(i).MkrNum, 3, Re3, Im3)
+                        MkrSub.LoadMarker(0, CsrRec(i).MkrNum, mkG, Re3, Im3)
                         If Sys.FrqSweep = False Then
                             .plotGM(SmithChart, Re3, -Im3, 32)
                         Else
@@ -95,7 +95,7 @@ Friend Class Draw_Chart
                             ' the current one. The active frequency is drawn in colour 1 and the
                             ' other points in colour 32.
                             For i1 = 1 To Sys.Point - 1
-                                MkrSub.LoadMarker(i1, CsrRec(i).MkrNum, 3, Re4, Im4)
+                                MkrSub.LoadMarker(i1, CsrRec(i).MkrNum, mkG, Re4, Im4)
                                 If i1 = Sys.Point - 1 Then
                                     .plotGMX(SmithChart, Re4, -Im4, 1)
                                 ElseIf i1 = frq Then
@@ -108,13 +108,13 @@ Friend Class Draw_Chart
                             Next
                         End If
                         Enable.Circle.EraseCsr.EraseConj = True
-                    Case 5
+                    Case CsrSWR
                         CircleSWR(CsrRec(i).Operand.Re, 41) : Enable.Circle.EraseCsr.EraseSWR = True
                         Enable.Chart.SWRcursor.Ers = True
-                    Case 6
+                    Case CsrQ
                         CircleQ(CsrRec(i).Operand.Re, 42)
                         Enable.Chart.Qcursor.Ers = True
-                    Case 21
+                    Case CsrIpt
                         CircleReIm(SmithChart, CInt(CsrRec(i).Operand.Re), 43) : Enable.Chart.ImpCursorErase = True
                 End Select
             Next
@@ -189,7 +189,7 @@ Friend Class Draw_Chart
             DrawChart()
             ' Cursors are drawn only when the first cursor record has an operation. Later records
             ' are not checked on their own.
-            If CsrRec(0).Operation <> 0 Then
+            If CsrRec(0).Operation <> opNew Then
                 DrawCircle()
             End If
             If MkrSetSts.Clear = False Then TraceMarker()
@@ -284,34 +284,34 @@ Friend Class Draw_Chart
             For SW = 0 To Disp_mkr
                 ' The marker's Operation picks the drawing: 0 is a plain point, 1–5 impedance
                 ' moves, 11–15 admittance moves, and 21–23 line moves. Other codes draw nothing.
-                Select Case Mkr.LoadMarker(freq, SW, 255, Xre, Xim).Operation
-                    Case 0
+                Select Case Mkr.LoadMarker(freq, SW, opNop, Xre, Xim).Operation
+                    Case opNew
                         PrintNewMarker(SW)
-                    Case 3
+                    Case opSerialC
                         TraceZmarker(freq, SW)
-                    Case 2
+                    Case opSerialL
                         TraceZmarker(freq, SW)
-                    Case 1
+                    Case opSerialR
                         TraceZmarker(freq, SW)
-                    Case 4
+                    Case opSerialX
                         TraceZmarker(freq, SW)
-                    Case 5
+                    Case opSerialY
                         TraceZmarker(freq, SW)
-                    Case 13
+                    Case opPararelC
                         TraceYmarker(freq, SW)
-                    Case 12
+                    Case opPararelL
                         TraceYmarker(freq, SW)
-                    Case 11
+                    Case opPararelR
                         TraceYmarker(freq, SW)
-                    Case 14
+                    Case opPararelX
                         TraceYmarker(freq, SW)
-                    Case 15
+                    Case opPararelZ
                         TraceYmarker(freq, SW)
-                    Case 23
+                    Case opConnTL_d
                         TraceLDmarker(freq, SW)
-                    Case 22
+                    Case opConnTL_l
                         TraceLWmarker(freq, SW)
-                    Case 21
+                    Case opConnTL_m
                         TraceLMmarker(freq, SW)
                     Case Else '  ' 該当するマーカタイプがない（有り得ない）
                 End Select
@@ -323,7 +323,7 @@ Friend Class Draw_Chart
         Dim Mkr As New Mr_Smith_Marker
         Dim frq As Integer = Active_frq
         Dim Re, Im As Double
-        If Mkr.LoadMarker(frq, i, 0, Re, Im).Check Then
+        If Mkr.LoadMarker(frq, i, mkZ, Re, Im).Check Then
             markZ(Re, Im, i)
         End If
     End Sub
@@ -340,8 +340,8 @@ Friend Class Draw_Chart
             ' are valid, so gaps in the sweep stay open. The last point is drawn after the loop
             ' with the end symbol.
             For i = 0 To Sys.Point - 2
-                mkr1 = Mkr.LoadMarker(i, Mn, 255, xre, xim)
-                mkr2 = Mkr.LoadMarker(i + 1, Mn, 255, xre, xim)
+                mkr1 = Mkr.LoadMarker(i, Mn, opNop, xre, xim)
+                mkr2 = Mkr.LoadMarker(i + 1, Mn, opNop, xre, xim)
                 If mkr1.Check = True Then
                     Select Case i
                         Case 0
@@ -357,7 +357,7 @@ Friend Class Draw_Chart
                 If mkr1.Check And mkr2.Check Then .Draw_line(SmithChart, mkr1.Re, mkr1.Im, mkr2.Re, mkr2.Im, .Gen_Pen_Data(51, 1))
             Next
             i = Sys.Point - 1
-            mkr1 = Mkr.LoadMarker(i, Mn, 255, xre, xim)
+            mkr1 = Mkr.LoadMarker(i, Mn, opNop, xre, xim)
             If mkr1.Check = True Then
                 .plotGMX(SmithChart, mkr1.Re, mkr1.Im, C)
             End If

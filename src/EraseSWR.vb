@@ -39,7 +39,7 @@ Public Class EraseSWR
         '
         Select Case Mode
             ' Modes other than 5, 6 and 21 keep the designer layout.
-            Case 5  ' SWRカーソル
+            Case CsrSWR  ' SWRカーソル
                 Me.Text = "Erase SWR cursor"
                 p.X = 24
                 p.Y = 10
@@ -52,7 +52,7 @@ Public Class EraseSWR
                 SWRCircleList.Location = p
                 SWRCircleList.Width = 73
                 SWRCircleList.Height = 64
-            Case 6  ' Qカーソル
+            Case CsrQ  ' Qカーソル
                 Me.Text = "Erase Q cursor"
                 p.X = 24
                 p.Y = 10
@@ -65,7 +65,7 @@ Public Class EraseSWR
                 SWRCircleList.Location = p
                 SWRCircleList.Width = 73
                 SWRCircleList.Height = 64
-            Case 21 ' ユーザデファインド
+            Case CsrIpt ' ユーザデファインド
                 Me.Text = "Erase user defined cursor"
                 p.X = 16
                 p.Y = 0
@@ -106,7 +106,7 @@ Public Class EraseSWR
             If CsrKeep.Operation = Op Then
                 If CsrKeep.MkrNum = 255 Then    ' &HFF 以外はマーカー属性
                     Select Case Op
-                        Case 21 ' ユーザーデファインド
+                        Case CsrIpt ' ユーザーデファインド
                             SWRCircleList.Items.Add(CsrKeep.OperandTxt)
                         Case Else
                             ' Str adds a leading sign space. The list keeps this order, so the
@@ -143,7 +143,7 @@ Public Class EraseSWR
                 CsrIndex = ListUpIndex(k)
                 ' Operation = 0 marks a hole, and the compaction below finds holes only by this
                 ' value.
-                CsrRec(CsrIndex).Operation = 0
+                CsrRec(CsrIndex).Operation = opNew
                 CsrRec(CsrIndex).Operand.Re = 0.0
                 CsrRec(CsrIndex).MkrNum = 0
             End If
@@ -157,7 +157,7 @@ Public Class EraseSWR
         ' For example, A,0,0,B with LastCursor 3 becomes A,B with LastCursor 1.
         Do
             ' 穴を探す。穴の開始地点でループを抜ける。
-            If CsrRec(CsrIndex).Operation <> 0 Then
+            If CsrRec(CsrIndex).Operation <> opNew Then
                 ' 穴がない場合（穴は必ず現在の LastCsrot以下）
                 If LastCursor <= CsrIndex Then
                     Exit Do

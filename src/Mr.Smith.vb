@@ -69,17 +69,17 @@ Partial Public Class Mr_Smith
         ' Only chart types 0, 1 and 2 draw. Exactly one of the three chart menu items is left
         ' checked. Any other value draws nothing and leaves the checks unchanged.
         Select Case Sys.ChartType
-            Case 0
+            Case chZ
                 Z_chart.Checked = True
                 Y_chart.Checked = False
                 I_chart.Checked = False
                 DrawChartPrg.DrawChartZ()
-            Case 1
+            Case chY
                 Z_chart.Checked = False
                 Y_chart.Checked = True
                 I_chart.Checked = False
                 DrawChartPrg.DrawChartY()
-            Case 2
+            Case chI
                 Z_chart.Checked = False
                 Y_chart.Checked = False
                 I_chart.Checked = True
@@ -277,31 +277,31 @@ Partial Public Class Mr_Smith
 
         Select Case Tp
 
-            Case 0
+            Case mkZ
                 GM.dispZ(MkrInf, MkrStrR, MkrStr, MkrStrP)
                 MkrUnit = "Ω"
 
-            Case 1
+            Case mkY
                 GM.dispZ(MkrInf, MkrStrR, MkrStr, MkrStrP)
                 MkrUnit = "S"
 
             ' Types 2 and 4 show polar form: the magnitude through GMK, then at most 8 characters
             ' of the angle from Str, which starts with a space for non-negative numbers.
-            Case 2
+            Case mkS
 
                 MkrStr = utl.GMK(Re)
 				MkrStrP = Strings.Left(Str(Im), 8)
 				MkrStrR = "U ∠"
 				MkrUnit = "deg"
 
-            Case 4
+            Case mkW
 
                 MkrStr = utl.GMK(Re)
 				MkrStrP = Strings.Left(Str(Im), 8)
                 MkrStrR = "U ∠"
                 MkrUnit = "deg"
 
-            Case 3
+            Case mkG
 
                 GM.dispZ(MkrInf, MkrStrR, MkrStr, MkrStrP)
                 MkrUnit = "U"
@@ -388,12 +388,12 @@ Partial Public Class Mr_Smith
         Dim utl As New UTL1
         Dim dbRe, dbIm As Double
 
-        Marker.LoadMarker(Active_frq, ActiveMarker, 2, dbRe, dbIm)
+        Marker.LoadMarker(Active_frq, ActiveMarker, mkS, dbRe, dbIm)
 
         utl.GMK(dbRe)
         Strings.Left(Str(dbIm), 8)
 
-        Mkr(Active_frq, ActiveMarker).Tp = 2
+        Mkr(Active_frq, ActiveMarker).Tp = mkS
 
     End Sub
     Private Sub PrintMarker(ByVal Re As Double, ByVal Im As Double, ByVal Tp As Integer)
@@ -418,30 +418,30 @@ Partial Public Class Mr_Smith
 
         Select Case Tp
 
-            Case 0
+            Case mkZ
 
                 GM.dispZ(MkrInf, MkrStrR, MkrStr, MkrStrP)
                 MkrRe = CDbl(MkrStr)
                 MkrIm = CDbl(MkrStrP)
 
-            Case 1
+            Case mkY
                 GM.dispZ(MkrInf, MkrStrR, MkrStr, MkrStrP)
                 MkrRe = CDbl(MkrStr)
                 MkrIm = CDbl(MkrStrP)
 
-            Case 2
+            Case mkS
 
                 MkrRe = CDbl(utl.GMK(Re))
                 MkrIm = CDbl(Strings.Left(Str(Im), 8))
                 MkrStrR = "u ∠"
 
-            Case 4
+            Case mkW
 
                 MkrRe = CDbl(utl.GMK(Re))
                 MkrIm = CDbl(Strings.Left(Str(Im), 8))
                 MkrStrR = "u ∠"
 
-            Case 3
+            Case mkG
 
                 GM.dispZ(MkrInf, MkrStrR, MkrStr, MkrStrP)
                 MkrRe = CDbl(MkrStr)
@@ -482,13 +482,13 @@ Partial Public Class Mr_Smith
         ' siemens.
         Select Case Sys.ChartType
 
-            Case 0, 2
+            Case chZ, chI
 
                 ZIN.Re = ReOut
                 ZIN.Im = ImOut
                 Unit = "Ω"
 
-            Case 1
+            Case chY
 
                 GM.YtoZ(ReOut, ImOut, ReOutY, ImOutY)
 
@@ -526,7 +526,7 @@ Partial Public Class Mr_Smith
         MkrSetSts.MousePoint.Re = gamRe
         MkrSetSts.MousePoint.Im = gamIm
         MkrSetSts.MarkerType = Sys.ChartType
-        MkrSetSts.Command = 100
+        MkrSetSts.Command = opMouse
 
 		MarkerSetting()
 
@@ -627,7 +627,7 @@ Partial Public Class Mr_Smith
 		SelectReIm.Checked = False
 		SelectReIm.Enabled = False
 
-        ZMkrData = Marker.LoadMarker(Frq_No, Mkr_No, 255, BufferRe, BufferIm)
+        ZMkrData = Marker.LoadMarker(Frq_No, Mkr_No, opNop, BufferRe, BufferIm)
 
 		' If the loaded marker reports Check False, the whole type group is disabled.
 		If ZMkrData.Check = True Then
@@ -637,31 +637,31 @@ Partial Public Class Mr_Smith
 			Select Case ZMkrData.Tp
 				' Normalise is offered only for types 0 and 1. The Re/Im option applies to types 2
 				' and 3, and only type 3 checks it.
-				Case 0
+				Case mkZ
 					SelectZmarker.Checked = True
 					SelectNormarize.Enabled = True
                     If ZMkrData.Norm = True Then
                         SelectNormarize.Checked = True
                     End If
-                Case 1
+                Case mkY
                     SelectYmarker.Checked = True
 
                     SelectNormarize.Enabled = True
                     If ZMkrData.Norm = True Then
                         SelectNormarize.Checked = True
                     End If
-                Case 2
+                Case mkS
                     SelectGmarker.Checked = True
                     SelectReIm.Enabled = True
 
 
                     SelectReIm.Checked = False
 
-                Case 4
+                Case mkW
                     SelectSmarker.Enabled = True
                     SelectSmarker.Checked = True
 
-                Case 3
+                Case mkG
                     SelectGmarker.Checked = True
                     SelectReIm.Enabled = True
                     SelectReIm.Checked = True

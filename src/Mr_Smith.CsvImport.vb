@@ -100,12 +100,12 @@ Partial Public Class Mr_Smith
                         ' Any tp other than 0, 2 or 3 leaves Re and Im at the previous row's
                         ' values, or at 0 on the first row.
                         Select Case tp
-                            Case 2 '大きさ・位相角
+                            Case LoadCsv.FrqSweepcsvMag '大きさ・位相角
                                 cmn.XY(ReCsv, ImCsv, Re, Im)
-                            Case 3 '実部・虚部
+                            Case LoadCsv.FrqSweepcsvReIm '実部・虚部
                                 Re = ReCsv
                                 Im = ImCsv
-                            Case 0 'インピーダンス
+                            Case LoadCsv.FrqSweepcsvVKTZ 'インピーダンス
                                 ' A real part that fails ValChk is replaced by 1e-12 before the Z
                                 ' to Gamma conversion.
                                 If Not val.ValChk(ReCsv) Then
@@ -122,7 +122,7 @@ Partial Public Class Mr_Smith
                         Mkr(i, 0).OpeParam.Im = 0.0#
                         Mkr(i, 0).OpeParam.Re = 0.0#
                         Mkr(i, 0).Operand = 0
-                        Mkr(i, 0).Operation = 0
+                        Mkr(i, 0).Operation = opNew
                         Mkr(i, 0).Re = Re
                         Mkr(i, 0).Tp = tp
                         Mkr(i, 0).Txt = ""
@@ -176,7 +176,7 @@ LoadError:
             If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 ' Operation 0 in slot 0 means no cursor exists yet, so slot LastCursor is reused
                 ' instead of a new one being appended.
-                If CsrRec(0).Operation = 0 Then
+                If CsrRec(0).Operation = opNew Then
                     i = LastCursor
                     cnt = LastCsrTable
                 Else
@@ -187,7 +187,7 @@ LoadError:
                 End If
                 ' Operation 21 marks a cursor drawn from CsrTable. Operand.Re holds its CsrTable
                 ' row, and MkrNum 255 ties it to no marker.
-                CsrRec(i).Operation = 21
+                CsrRec(i).Operation = CsrIpt
                 CsrRec(i).Operand.Re = cnt
                 CsrRec(i).MkrNum = 255
                 JobName = OpenFileDialog1.FileName()
@@ -196,7 +196,7 @@ LoadError:
                     CsrRec(i).OperandTxt = Strings.Right(JobName, 35)
                     MainWindow.Refresh()
                 Else
-                    CsrRec(i).Operation = 0
+                    CsrRec(i).Operation = opNew
                     CsrRec(i).Operand.Re = 0.0#
                     CsrRec(i).MkrNum = 0
                     ' On failure the counters are rolled back only if a slot was appended, so a
@@ -231,12 +231,12 @@ LoadError:
             Input(1, XCsv)
             Input(1, YCsv)
             Select Case tp
-                Case 2 '大きさ・位相角
+                Case LoadCsv.FrqSweepcsvMag '大きさ・位相角
                     cmn.XY(XCsv, YCsv, Re, Im)
-                Case 3 '実部・虚部
+                Case LoadCsv.FrqSweepcsvReIm '実部・虚部
                     Re = XCsv
                     Im = YCsv
-                Case 0 'インピーダンス
+                Case LoadCsv.FrqSweepcsvVKTZ 'インピーダンス
                     If Not val.ValChk(XCsv) Then
                         XCsv = 0.000000000001
                     End If
@@ -280,19 +280,19 @@ Error_handle:
         End If
         Select Case e.KeyCode
             Case Windows.Forms.Keys.F
-                MenuKey = 1
+                MenuKey = keyF
             Case Windows.Forms.Keys.R
-                MenuKey = 3
+                MenuKey = keyR
             Case Windows.Forms.Keys.C
-                MenuKey = 4
+                MenuKey = keyC
             Case Windows.Forms.Keys.W
-                MenuKey = 5
+                MenuKey = keyW
             Case Windows.Forms.Keys.H
-                MenuKey = 7
+                MenuKey = keyH
             Case Windows.Forms.Keys.Delete
-                MenuKey = 8
+                MenuKey = keyD
             Case Windows.Forms.Keys.None
-                MenuKey = 0
+                MenuKey = keyNon
         End Select
     End Sub
 
@@ -308,53 +308,53 @@ Error_handle:
         End If
         Select Case e.KeyCode
             Case Windows.Forms.Keys.F
-                MenuKey = 1
+                MenuKey = keyF
             Case Windows.Forms.Keys.M
-                MenuKey = 2
+                MenuKey = keyM
             Case Windows.Forms.Keys.R
-                MenuKey = 3
+                MenuKey = keyR
             Case Windows.Forms.Keys.C
-                MenuKey = 4
+                MenuKey = keyC
             Case Windows.Forms.Keys.W
-                MenuKey = 5
+                MenuKey = keyW
             Case Windows.Forms.Keys.T
-                MenuKey = 6
+                MenuKey = keyT
             Case Windows.Forms.Keys.H
-                MenuKey = 7
+                MenuKey = keyH
             Case Windows.Forms.Keys.Delete
-                MenuKey = 8
+                MenuKey = keyD
         End Select
         ' MenuKey and ALTkey are copied and then reset before any action, so each key release
         ' fires at most once.
         key = MenuKey
         alt = ALTkey
-        MenuKey = 0
+        MenuKey = keyNon
         ALTkey = False
         If alt Then
             Select Case key
-                Case 1
+                Case keyF
                     M_program.PerformClick()
-                Case 2
+                Case keyM
                     M_marker.PerformClick()
-                Case 3
+                Case keyR
                     M_Rotate.PerformClick()
-                Case 4
+                Case keyC
                     M_Circle.PerformClick()
-                Case 5
+                Case keyW
                     M_option.PerformClick()
-                Case 6
+                Case keyT
                     M_tool.PerformClick()
-                Case 7
+                Case keyH
                     HelpMenu.PerformClick()
                 ' When Alt is pressed and released on its own, ALTkey stays set, so the next
                 ' letter key released (Alt, then F) opens its menu.
-                Case 0
+                Case keyNon
                     ALTkey = alt
                 Case Else
 
             End Select
         Else
-            If (key = 8) Then
+            If (key = keyD) Then
                 ' Delete without Alt erases a marker only when marker data is loaded.
                 If Mkr(0, 0).Check Then
                     EraceMarkerMain()
@@ -367,7 +367,7 @@ Error_handle:
         Dim CircleNum As Integer
 
         ' Circle number 7 must match the value that EraseConj_Click erases.
-        CircleNum = &H7
+        CircleNum = CsrConj
         If CircleMain(CircleNum) Then
             Enable.Circle.EraseCsr.EraseConj = True
         End If
@@ -376,7 +376,7 @@ Error_handle:
     Private Sub EraseConj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EraseConj.Click
         Dim c As Integer
 
-        c = 7
+        c = CsrConj
         If Not EraseCircleMain(ActiveMarker, c) Then NotFindCsrMsg()
         Enable.Circle.EraseCsr.EraseConj = CircleEraseEnableCheck(c)
     End Sub

@@ -65,7 +65,7 @@ Partial Public Class Mr_Smith
         MkrMod = False
         ' 101, 102 and 103 select the Z, Y and S11 entry dialogs. Edit_Marker_Click uses the same
         ' codes.
-        MkrSetSts.Command = 101
+        MkrSetSts.Command = opRX
         MarkerSetting()
     End Sub
 
@@ -75,7 +75,7 @@ Partial Public Class Mr_Smith
         If Not Mk.CheckMarkIndex() Then Exit Sub
         SetDialogPosition() 'ダイアログの位置の計算
         MkrMod = False
-        MkrSetSts.Command = 102
+        MkrSetSts.Command = opGB
         MarkerSetting()
     End Sub
 
@@ -85,7 +85,7 @@ Partial Public Class Mr_Smith
         If Not Mk.CheckMarkIndex() Then Exit Sub
         SetDialogPosition() 'ダイアログの位置の計算
         MkrMod = False
-        MkrSetSts.Command = 103
+        MkrSetSts.Command = opMagPhase
         MarkerSetting()
     End Sub
 
@@ -113,16 +113,16 @@ Partial Public Class Mr_Smith
         ' Types 0 and 1 edit as Z and Y. Types 2, 3 and 4 all use the S11 dialog (103). Any other
         ' type leaves the command as it was.
         Select Case SysP
-            Case 0
-                MkrSetSts.Command = 101
-            Case 1
-                MkrSetSts.Command = 102
-            Case 2
-                MkrSetSts.Command = 103
-            Case 3
-                MkrSetSts.Command = 103
-            Case 4
-                MkrSetSts.Command = 103
+            Case mkZ
+                MkrSetSts.Command = opRX
+            Case mkY
+                MkrSetSts.Command = opGB
+            Case mkS
+                MkrSetSts.Command = opMagPhase
+            Case mkG
+                MkrSetSts.Command = opMagPhase
+            Case mkW
+                MkrSetSts.Command = opMagPhase
         End Select
         MarkerSetting()
 
@@ -153,7 +153,7 @@ Partial Public Class Mr_Smith
         SetDialogPosition() 'ダイアログの位置の計算
         ' Series modes are 1 to 5, parallel modes 11 to 15 and line modes 21 to 23. The mode must
         ' be set before SetParamRotate and the dialog.
-        ParamRotate.Mode = 4
+        ParamRotate.Mode = opSerialX
         Msgtxt = "Rotate series X"
         SetParamRotate(Msgtxt)
         SetRotateForm.ShowDialog() 'パラメータセットの実行
@@ -169,7 +169,7 @@ Partial Public Class Mr_Smith
         If Not ChkMkIdx.CheckMarkIndex() Then Exit Sub
         'マーカパラメータセット、可能な回転モードの設定、コマンド内容の設定
         SetDialogPosition() 'ダイアログの位置の計算
-        ParamRotate.Mode = 3
+        ParamRotate.Mode = opSerialC
         Msgtxt = "Rotate series C"
         ParamRotate.Title = Msgtxt
         SetParamRotate(Msgtxt)
@@ -185,7 +185,7 @@ Partial Public Class Mr_Smith
         If Not ChkMkIdx.CheckMarkIndex() Then Exit Sub
         'マーカパラメータセット、可能な回転モードの設定、コマンド内容の設定
         SetDialogPosition() 'ダイアログの位置の計算
-        ParamRotate.Mode = 2
+        ParamRotate.Mode = opSerialL
         Msgtxt = "Rotate series L"
         ParamRotate.Title = Msgtxt
         SetParamRotate(Msgtxt)
@@ -201,7 +201,7 @@ Partial Public Class Mr_Smith
         If Not ChkMkIdx.CheckMarkIndex() Then Exit Sub
         'マーカパラメータセット、可能な回転モードの設定、コマンド内容の設定
         SetDialogPosition() 'ダイアログの位置の計算
-        ParamRotate.Mode = 1
+        ParamRotate.Mode = opSerialR
         Msgtxt = "Rotate series R"
         ParamRotate.Title = Msgtxt
         SetParamRotate(Msgtxt)
@@ -217,7 +217,7 @@ Partial Public Class Mr_Smith
         If Not ChkMkIdx.CheckMarkIndex() Then Exit Sub
         'マーカパラメータセット、可能な回転モードの設定、コマンド内容の設定
         SetDialogPosition() 'ダイアログの位置の計算
-        ParamRotate.Mode = 14
+        ParamRotate.Mode = opPararelX
         Msgtxt = "Rotate Parallel X"
         ParamRotate.Title = Msgtxt
         SetParamRotate(Msgtxt)
@@ -233,7 +233,7 @@ Partial Public Class Mr_Smith
         If Not ChkMkIdx.CheckMarkIndex() Then Exit Sub
         'マーカパラメータセット、可能な回転モードの設定、コマンド内容の設定
         SetDialogPosition() 'ダイアログの位置の計算
-        ParamRotate.Mode = 13
+        ParamRotate.Mode = opPararelC
         Msgtxt = "Rotate Parallel C"
         ParamRotate.Title = Msgtxt
         SetParamRotate(Msgtxt)
@@ -249,7 +249,7 @@ Partial Public Class Mr_Smith
         If Not ChkMkIdx.CheckMarkIndex() Then Exit Sub
         'マーカパラメータセット、可能な回転モードの設定、コマンド内容の設定
         SetDialogPosition() 'ダイアログの位置の計算
-        ParamRotate.Mode = 12
+        ParamRotate.Mode = opPararelL
         Msgtxt = "Rotate Parallel L"
         ParamRotate.Title = Msgtxt
         SetParamRotate(Msgtxt)
@@ -265,7 +265,7 @@ Partial Public Class Mr_Smith
         If Not ChkMkIdx.CheckMarkIndex() Then Exit Sub
         'マーカパラメータセット、可能な回転モードの設定、コマンド内容の設定
         SetDialogPosition() 'ダイアログの位置の計算
-        ParamRotate.Mode = 11
+        ParamRotate.Mode = opPararelR
         Msgtxt = "Rotate parallel R"
         ParamRotate.Title = Msgtxt
         SetParamRotate(Msgtxt)
@@ -282,7 +282,7 @@ Partial Public Class Mr_Smith
         'マーカパラメータセット、可能な回転モードの設定、コマンド内容の設定
         SetDialogPosition() 'ダイアログの位置の計算
         ' Parallel Z and series Y use SetRotate2. The line modes use SetRotate3.
-        ParamRotate.Mode = 15
+        ParamRotate.Mode = opPararelZ
         Msgtxt = "Rotate parallel Z"
         SetParamRotate(Msgtxt)
         SetRotateForm.ShowDialog() 'パラメータセットの実行
@@ -297,7 +297,7 @@ Partial Public Class Mr_Smith
         If Not ChkMkIdx.CheckMarkIndex() Then Exit Sub
         'マーカパラメータセット、可能な回転モードの設定、コマンド内容の設定
         SetDialogPosition() 'ダイアログの位置の計算
-        ParamRotate.Mode = 5
+        ParamRotate.Mode = opSerialY
         Msgtxt = "Rotate series Y"
         SetParamRotate(Msgtxt)
         SetRotateForm.ShowDialog() 'パラメータセットの実行
@@ -312,7 +312,7 @@ Partial Public Class Mr_Smith
         If Not ChkMkIdx.CheckMarkIndex() Then Exit Sub
         'マーカパラメータセット、可能な回転モードの設定、コマンド内容の設定
         SetDialogPosition() 'ダイアログの位置の計算
-        ParamRotate.Mode = 21
+        ParamRotate.Mode = opConnTL_m
         Msgtxt = "Rotate poat extention"
         SetParamRotate(Msgtxt)
         SetRotateForm.ShowDialog() 'パラメータセットの実行
@@ -327,7 +327,7 @@ Partial Public Class Mr_Smith
         If Not ChkMkIdx.CheckMarkIndex() Then Exit Sub
         'マーカパラメータセット、可能な回転モードの設定、コマンド内容の設定
         SetDialogPosition() 'ダイアログの位置の計算
-        ParamRotate.Mode = 22
+        ParamRotate.Mode = opConnTL_l
         Msgtxt = "Rotate poat extention"
         SetParamRotate(Msgtxt)
         SetRotateForm.ShowDialog() 'パラメータセットの実行
@@ -342,7 +342,7 @@ Partial Public Class Mr_Smith
         If Not ChkMkIdx.CheckMarkIndex() Then Exit Sub
         'マーカパラメータセット、可能な回転モードの設定、コマンド内容の設定
         SetDialogPosition() 'ダイアログの位置の計算
-        ParamRotate.Mode = 23
+        ParamRotate.Mode = opConnTL_d
         Msgtxt = "Rotate poat extention"
         SetParamRotate(Msgtxt)
         SetRotateForm.ShowDialog() 'パラメータセットの実行
@@ -417,28 +417,28 @@ Partial Public Class Mr_Smith
     End Sub
     '-------------------------------------　R円カーソルの設定＆消去　------------------------------------
     Private Sub CircleConstR_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CircleConstR.Click
-        Const ACTIVECIRCLE As Integer = 1 'R円カーソルの場合の値
+        Const ACTIVECIRCLE As Integer = CsrConstR 'R円カーソルの場合の値
         If CircleMain(ACTIVECIRCLE) Then
             Enable.Circle.EraseCsr.EraseR = True 'carsorが一つでもあれば消去項目を有効にする
         End If
     End Sub
     '-------------------------------------　G円カーソルの設定＆消去　------------------------------------
     Private Sub CircleConstG_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CircleConstG.Click
-        Const ACTIVECIRCLE As Integer = 2 'G円カーソルの場合の値
+        Const ACTIVECIRCLE As Integer = CsrConstG 'G円カーソルの場合の値
         If CircleMain(ACTIVECIRCLE) Then
             Enable.Circle.EraseCsr.EraseG = True 'carsorが一つでもあれば消去項目を有効にする
         End If
     End Sub
     '-------------------------------------　X円カーソルの設定＆消去　------------------------------------
     Private Sub CircleConstX_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CircleConstX.Click
-        Const ACTIVECIRCLE As Integer = 3 'X円カーソルの場合の値
+        Const ACTIVECIRCLE As Integer = CsrConstX 'X円カーソルの場合の値
         If CircleMain(ACTIVECIRCLE) Then
             Enable.Circle.EraseCsr.EraseX = True 'carsorが一つでもあれば消去項目を有効にする
         End If
     End Sub
     '-------------------------------------　B円カーソルの設定＆消去　------------------------------------
     Private Sub CircleConstB_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CircleConstB.Click
-        Const ACTIVECIRCLE As Integer = 4 'B円カーソルの場合の値
+        Const ACTIVECIRCLE As Integer = CsrConstB 'B円カーソルの場合の値
 
         If CircleMain(ACTIVECIRCLE) Then
             Enable.Circle.EraseCsr.EraseB = True 'carsorが一つでもあれば消去項目を有効にする
@@ -446,7 +446,7 @@ Partial Public Class Mr_Smith
     End Sub
     '-------------------------------------　SWR円カーソルの設定＆消去　------------------------------------
     Private Sub CircleConstSWR_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CircleConstSWR.Click
-        Const ACTIVECIRCLE As Integer = 5 'SWR円カーソルの場合の値
+        Const ACTIVECIRCLE As Integer = CsrSWR 'SWR円カーソルの場合の値
 
         If CircleMain(ACTIVECIRCLE) Then
             Enable.Circle.EraseCsr.EraseSWR = True 'carsorが一つでもあれば消去項目を有効にする
@@ -469,7 +469,7 @@ Partial Public Class Mr_Smith
                 ' A single remaining cursor is cleared by setting Operation to 0 instead of
                 ' shifting, because LastCursor cannot go below 0.
                 If LastCursor = 0 Then
-                    CsrRec(J).Operation = 0
+                    CsrRec(J).Operation = opNew
                     EraseCarsor.Enabled = False
                 Else
                     ' Entries above J move down one place, which keeps the table contiguous from 0
@@ -518,7 +518,7 @@ Partial Public Class Mr_Smith
     End Function
 
     Private Sub EraseCircleR_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles EraseCircleR.Click
-        Const Circle As Integer = 1
+        Const Circle As Integer = CsrConstR
 
         If Not EraseCircleMain(ActiveMarker, Circle) Then
             Call NotFindCsrMsg()
@@ -528,7 +528,7 @@ Partial Public Class Mr_Smith
         Enable.Circle.EraseCsr.EraseR = CircleEraseEnableCheck(Circle)
     End Sub
     Private Sub EraseCircleG_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles EraseCircleG.Click
-        Const Circle As Integer = 2
+        Const Circle As Integer = CsrConstG
 
         If Not EraseCircleMain(ActiveMarker, Circle) Then
             Call NotFindCsrMsg()
@@ -536,7 +536,7 @@ Partial Public Class Mr_Smith
         Enable.Circle.EraseCsr.EraseG = CircleEraseEnableCheck(Circle)
     End Sub
     Private Sub EraseCircleX_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles EraseCircleX.Click
-        Const Circle As Integer = 3
+        Const Circle As Integer = CsrConstX
 
         If Not EraseCircleMain(ActiveMarker, Circle) Then
             Call NotFindCsrMsg()
@@ -544,7 +544,7 @@ Partial Public Class Mr_Smith
         Enable.Circle.EraseCsr.EraseX = CircleEraseEnableCheck(Circle)
     End Sub
     Private Sub EraseCircleB_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles EraseCircleB.Click
-        Const Circle As Integer = 4
+        Const Circle As Integer = CsrConstB
 
         If Not EraseCircleMain(ActiveMarker, Circle) Then
             Call NotFindCsrMsg()
@@ -553,7 +553,7 @@ Partial Public Class Mr_Smith
     End Sub
 
     Private Sub EraseCircleSWR_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles EraseCircleSWR.Click
-        Const Circle As Integer = 5
+        Const Circle As Integer = CsrSWR
 
         If Not EraseCircleMain(ActiveMarker, Circle) Then
             Call NotFindCsrMsg()
@@ -608,7 +608,7 @@ Partial Public Class Mr_Smith
             Beep()
         Else
             SetDialogPosition() 'ダイアログの位置の計算
-            OptMenu.Mode = CStr(5)
+            OptMenu.Mode = CStr(CsrSWR)
             SetSWR.ShowDialog()
             If Idx < LastCursor Then
                 Enable.Chart.SWRcursor.Ers = True 'カーソル消去ボタンを有効にする
@@ -616,7 +616,7 @@ Partial Public Class Mr_Smith
                     Call CircleDrawEnable(False)
                 End If
             ElseIf Idx = 0 Then
-                If CsrRec(Idx).Operation = 5 Then
+                If CsrRec(Idx).Operation = CsrSWR Then
                     Enable.Chart.SWRcursor.Ers = True 'カーソル消去ボタンを有効にする
                 End If
             End If
@@ -633,7 +633,7 @@ Partial Public Class Mr_Smith
         ' The enable state is based on the count left after the dialog's erases.
         MaxC = 128
         SetDialogPosition() 'ダイアログの位置の計算
-        OptMenu.Mode = CStr(5)
+        OptMenu.Mode = CStr(CsrSWR)
         EraseSWR.ShowDialog()
         If LastCursor >= MaxC Then
             Call CircleDrawEnable(False)
@@ -658,7 +658,7 @@ Partial Public Class Mr_Smith
             Beep()
         Else
             SetDialogPosition() 'ダイアログの位置の計算
-            OptMenu.Mode = CStr(6)
+            OptMenu.Mode = CStr(CsrQ)
             SetSWR.ShowDialog()
             If Tmp < LastCursor Then
                 Enable.Chart.Qcursor.Ers = True 'カーソルの消去ボタンを有効にする
@@ -666,7 +666,7 @@ Partial Public Class Mr_Smith
                     Call CircleDrawEnable(False)
                 End If
             ElseIf Tmp = 0 Then
-                If CsrRec(Tmp).Operation = 6 Then
+                If CsrRec(Tmp).Operation = CsrQ Then
                     Enable.Chart.Qcursor.Ers = True 'カーソルの消去ボタンを有効にする
                 End If
             End If
@@ -682,7 +682,7 @@ Partial Public Class Mr_Smith
 
         MaxC = 128
         SetDialogPosition() 'ダイアログの位置の計算
-        OptMenu.Mode = CStr(6)
+        OptMenu.Mode = CStr(CsrQ)
         EraseSWR.ShowDialog()
         If LastCursor >= MaxC Then
             Call CircleDrawEnable(False)
@@ -701,7 +701,7 @@ Partial Public Class Mr_Smith
 
         MaxC = 128
         SetDialogPosition() 'ダイアログの位置の計算
-        OptMenu.Mode = CStr(21)
+        OptMenu.Mode = CStr(CsrIpt)
         EraseSWR.ShowDialog()
         If LastCursor >= MaxC Then
             Call CircleDrawEnable(False)
@@ -742,7 +742,7 @@ Partial Public Class Mr_Smith
 
         SEL = ActiveMarker
         For i = 0 To Sys.Point - 1
-            If NewTp <> 255 Then
+            If NewTp <> opNop Then
                 Mkr(i, SEL).Tp = NewTp
             End If
             Mkr(i, SEL).Norm = NewNorm
@@ -750,12 +750,12 @@ Partial Public Class Mr_Smith
     End Sub
 
     Private Sub SelectZmarker_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectZmarker.Click
-        ChangeMkrTp(0, SelectNormarize.Checked)
+        ChangeMkrTp(mkZ, SelectNormarize.Checked)
         RenewalMarkerList()
     End Sub
 
     Private Sub SelectYmarker_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectYmarker.Click
-        ChangeMkrTp(1, SelectNormarize.Checked)
+        ChangeMkrTp(mkY, SelectNormarize.Checked)
         RenewalMarkerList()
     End Sub
 
@@ -763,19 +763,19 @@ Partial Public Class Mr_Smith
         ' With Re/Im display on, G markers use type 3. Otherwise they use type 2.
         Select Case SelectReIm.Checked
             Case True
-                ChangeMkrTp(3, SelectNormarize.Checked)
+                ChangeMkrTp(mkG, SelectNormarize.Checked)
             Case Else
-                ChangeMkrTp(2, SelectNormarize.Checked)
+                ChangeMkrTp(mkS, SelectNormarize.Checked)
         End Select
         RenewalMarkerList()
     End Sub
     Private Sub SelectSmarker_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectSmarker.Click
-        ChangeMkrTp(4, SelectNormarize.Checked)
+        ChangeMkrTp(mkW, SelectNormarize.Checked)
         RenewalMarkerList()
     End Sub
 
     Private Sub SelectNormarize_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectNormarize.Click
-        ChangeMkrTp(255, SelectNormarize.Checked) 'マーカタイプは変更せず正規化ステータスのみ変更
+        ChangeMkrTp(opNop, SelectNormarize.Checked) 'マーカタイプは変更せず正規化ステータスのみ変更
         RenewalMarkerList()
     End Sub
 
@@ -784,9 +784,9 @@ Partial Public Class Mr_Smith
         If SelectGmarker.Checked = False Then Exit Sub
         Select Case SelectReIm.Checked
             Case True
-                ChangeMkrTp(3, SelectNormarize.Checked)
+                ChangeMkrTp(mkG, SelectNormarize.Checked)
             Case Else
-                ChangeMkrTp(2, SelectNormarize.Checked)
+                ChangeMkrTp(mkS, SelectNormarize.Checked)
         End Select
         RenewalMarkerList()
     End Sub

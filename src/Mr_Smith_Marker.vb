@@ -103,7 +103,7 @@ Public Class Mr_Smith_Marker
             For i = 0 To Sys.Point - 1
                 If (Mkr(i, MkrN).Operand = ActiveMarker) Then
                     Mkr(i, MkrN).Operand = 255
-                    Mkr(i, MkrN).Operation = 0
+                    Mkr(i, MkrN).Operation = opNew
                     Mkr(i, MkrN).Txt = txt
                     Mkr(i, MkrN).LenTxt = Len(Mkr(i, MkrN).Txt)
                 End If
@@ -218,11 +218,11 @@ Public Class Mr_Smith_Marker
                 Mkr(i, MkrNum).Re = 0   ' Active Marker of Real
                 Mkr(i, MkrNum).Im = 0   ' Active Marker of Imagin
                 Mkr(i, MkrNum).Operand = 0   ' Set of Marker No
-                Mkr(i, MkrNum).Operation = 255  ' Operation of Marker 
+                Mkr(i, MkrNum).Operation = opNop  ' Operation of Marker 
                 Mkr(i, MkrNum).Norm = False  ' Normalize -> Low or High Impedance
                 Mkr(i, MkrNum).LenTxt = 0
                 Mkr(i, MkrNum).Txt = ""
-                Mkr(i, MkrNum).Tp = 0   ' Marker Type
+                Mkr(i, MkrNum).Tp = mkZ   ' Marker Type
                 Mkr(i, MkrNum).Check = False      ' Marker Point of Setting Check
             Next MkrNum
 
@@ -233,11 +233,11 @@ Public Class Mr_Smith_Marker
             BUMkr(i).Re = 0
             BUMkr(i).Im = 0
             BUMkr(i).Operand = 0
-            BUMkr(i).Operation = 255
+            BUMkr(i).Operation = opNop
             BUMkr(i).Norm = False
             BUMkr(i).LenTxt = 0
             BUMkr(i).Txt = ""
-            BUMkr(i).Tp = 0
+            BUMkr(i).Tp = mkZ
             BUMkr(i).Check = False
         Next i
 
@@ -284,21 +284,21 @@ Public Class Mr_Smith_Marker
         ' 1 is admittance (taken through impedance), 2 is polar, 3 is already reflection, and 4 is
         ' an SWR magnitude with Im as the angle. Any other Tp stores 0 and 0.
         Select Case Tp
-            Case 0
+            Case mkZ
                 cParam.ZtoGamma(Re, Im, _Re, _Im)
                 Mr_Smith_common.Mkr(frq, LastMarker).Norm = False
-            Case 1
+            Case mkY
                 cParam.YtoZ(Re, Im, zRe, zIm)
                 cParam.ZtoGamma(zRe, zIm, _Re, _Im)
                 Mr_Smith_common.Mkr(frq, LastMarker).Norm = False
-            Case 2
+            Case mkS
                 cParam.XY(Re, Im, _Re, _Im)
                 Mr_Smith_common.Mkr(frq, LastMarker).Norm = False
-            Case 3
+            Case mkG
                 _Re = Re
                 _Im = Im
                 Mr_Smith_common.Mkr(frq, LastMarker).Norm = False
-            Case 4
+            Case mkW
                 Work = cParam.SWRtoGamma(Re)
                 cParam.XY(Work, Im, _Re, _Im)
                 Mr_Smith_common.Mkr(frq, LastMarker).Norm = False
@@ -342,21 +342,21 @@ Public Class Mr_Smith_Marker
         Dim zIm As Double
 
         Select Case Tp
-            Case 0
+            Case mkZ
                 cParam.ZtoGamma(Re, Im, _Re, _Im)
                 Mr_Smith_common.Mkr(frq, ActiveMarker).Norm = False
-            Case 1
+            Case mkY
                 cParam.YtoZ(Re, Im, zRe, zIm)
                 cParam.ZtoGamma(zRe, zIm, _Re, _Im)
                 Mr_Smith_common.Mkr(frq, ActiveMarker).Norm = False
-            Case 2
+            Case mkS
                 cParam.XY(Re, Im, _Re, _Im)
                 Mr_Smith_common.Mkr(frq, ActiveMarker).Norm = False
-            Case 3
+            Case mkG
                 _Re = Re
                 _Im = Im
                 Mr_Smith_common.Mkr(frq, ActiveMarker).Norm = False
-            Case 4
+            Case mkW
                 Work = cParam.SWRtoGamma(Re)
                 cParam.XY(Work, Im, _Re, _Im)
                 Mr_Smith_common.Mkr(frq, ActiveMarker).Norm = False
@@ -416,30 +416,30 @@ Public Class Mr_Smith_Marker
 
         ' A Tp of 255 asks for the stored type, so the values come back in the form they were
         ' entered. Any unlisted Tp leaves Re and Im unchanged.
-        If Tp = 255 Then
+        If Tp = opNop Then
             Tp = Mkr(fn, Mn).Tp
         End If
 
         Select Case Tp
-            Case 0
+            Case mkZ
 
                 cParam.GammatoZ(_Re, _Im, Re, Im)
 
-            Case 1
+            Case mkY
 
                 cParam.GammatoZ(_Re, _Im, zRe, zIm)
                 cParam.YtoZ(zRe, zIm, Re, Im)
 
-            Case 2
+            Case mkS
 
                 cParam.Rtheta(_Re, _Im, Re, Im)
 
-            Case 3
+            Case mkG
 
                 Re = _Re
                 Im = _Im
 
-            Case 4
+            Case mkW
 
                 cParam.Rtheta(_Re, _Im, Re, Im)
                 ' Re is overwritten with the standing wave ratio computed from the stored

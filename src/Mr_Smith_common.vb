@@ -513,15 +513,15 @@ flgFALSE:
         Enable.Circle.EraseCsr.EraseSWR = Enable.Circle.EraseCsr.EraseSWR And Csrst
         ' A ChartType outside 0–2 leaves the three chart flags as they were.
         Select Case Sys.ChartType
-            Case 0
+            Case chZ
                 Enable.Chart.Zchart = True
                 Enable.Chart.Ychart = False
                 Enable.Chart.Ichart = False
-            Case 1
+            Case chY
                 Enable.Chart.Zchart = False
                 Enable.Chart.Ychart = True
                 Enable.Chart.Ichart = False
-            Case 2
+            Case chI
                 Enable.Chart.Zchart = False
                 Enable.Chart.Ychart = False
                 Enable.Chart.Ichart = True
@@ -587,7 +587,7 @@ flgFALSE:
         ' Example: 640 − 199 = 441 wide, and 468 − 55 = 413 high.
         Scrn.ChartWidth = Scrn.Width - 199
         Scrn.ChartHeight = Scrn.Height - 55
-        Sys.ChartType = 0
+        Sys.ChartType = chZ
         ' These three values fill SCL(0..2), the only slots the array has.
         SCL(0) = 0.333333333333333
         SCL(1) = 1.0
@@ -624,7 +624,7 @@ flgFALSE:
     ''' </summary>
     Friend Sub SetGeneralParametars()
         Gen.Pie = 3.14159265354
-        Gen.c = 2.99792458E+08
+        Gen.c = MathConst.c
         Gen.Rad = Gen.Pie / 180.0
         Gen.Deg = 180.0 / Gen.Pie
     End Sub

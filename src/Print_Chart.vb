@@ -91,19 +91,19 @@ Public Class Print_Chart
 
             Select Case CsrRec(i).Operation
                 Case CsrOperation.x
-                    Mkr.LoadMarker(Active_frq, CsrRec(i).MkrNum, 0, Rs, Xs)
+                    Mkr.LoadMarker(Active_frq, CsrRec(i).MkrNum, mkZ, Rs, Xs)
                     PrnGraph.plotX(Rs, rmin, rmax, 31, 1, e)            '   定抵抗円
                 Case CsrOperation.b
-                    Mkr.LoadMarker(Active_frq, CsrRec(i).MkrNum, 1, Gp, Bp)
+                    Mkr.LoadMarker(Active_frq, CsrRec(i).MkrNum, mkY, Gp, Bp)
                     PrnGraph.plotB(Gp, xmin, xmax, 31, 1, e)            '   定抵抗円
                 Case CsrOperation.r
-                    Mkr.LoadMarker(Active_frq, CsrRec(i).MkrNum, 0, Rs, Xs)
+                    Mkr.LoadMarker(Active_frq, CsrRec(i).MkrNum, mkZ, Rs, Xs)
                     PrnGraph.plotR(0, rmax, Xs, 400, 31, 1, e)          '   定高周波抵抗円
                 Case CsrOperation.g
-                    Mkr.LoadMarker(Active_frq, CsrRec(i).MkrNum, 1, Gp, Bp)
+                    Mkr.LoadMarker(Active_frq, CsrRec(i).MkrNum, mkY, Gp, Bp)
                     PrnGraph.plotG(0, xmax, Bp, 400, 31, 1, e)          '   定高周波コンダクタンス円
                 Case CsrOperation.rx
-                    Mkr.LoadMarker(0, CsrRec(i).MkrNum, 3, Impedance.Re, Impedance.Im)
+                    Mkr.LoadMarker(0, CsrRec(i).MkrNum, mkG, Impedance.Re, Impedance.Im)
                     ' Every point in this branch is plotted with its imaginary part negated, both
                     ' in the single-point case and in the sweep.
                     If Sys.FrqSweep = False Then
@@ -117,7 +117,7 @@ Public Class Print_Chart
                         ' where this one ended. The first point uses plotGMT and the last uses
                         ' plotGMX.
                         For F = 1 To Sys.Point - 1
-                            Mkr.LoadMarker(F, CsrRec(i).MkrNum, 3, CurImpedance.Re, CurImpedance.Im)
+                            Mkr.LoadMarker(F, CsrRec(i).MkrNum, mkG, CurImpedance.Re, CurImpedance.Im)
                             If F = Sys.Point - 1 Then
                                 PrnGraph.plotGMX(CurImpedance.Re, -CurImpedance.Im, 1, e)
                             Else
@@ -387,7 +387,7 @@ Public Class Print_Chart
         For i = 0 To LastPtr
             ' Status 255 makes LoadMarker return the marker's operation, which picks the trace
             ' routine. Operations not listed here are skipped.
-            Select Case Mkr.LoadMarker(fn, i, 255, R, X).Operation
+            Select Case Mkr.LoadMarker(fn, i, opNop, R, X).Operation
                 Case MkrOperation.none
                     PrintNewMarker(i, e)
                 Case MkrOperation.r,
@@ -419,7 +419,7 @@ Public Class Print_Chart
         Dim Mx As Double
         Dim My As Double
         ' マーカーのプロット
-        Mkr_Flag = Mkr.LoadMarker(fn, i, 0, Mx, My).Check
+        Mkr_Flag = Mkr.LoadMarker(fn, i, mkZ, Mx, My).Check
         If Mkr_Flag Then markZ(Mx, My, i, e)
     End Sub
 
@@ -446,8 +446,8 @@ Public Class Print_Chart
         ' Points are taken in pairs (i, i + 1), so the loop stops at Sys.Point - 2. The final
         ' point gets its end symbol after the loop.
         For i = 0 To Sys.Point - 2
-            MkrObj0 = Pmkr.LoadMarker(i, Mn, 255, R, X)      '   255 :  マーカー操作を返してほしい
-            MkrObj1 = Pmkr.LoadMarker(i + 1, Mn, 255, R, X)
+            MkrObj0 = Pmkr.LoadMarker(i, Mn, opNop, R, X)      '   255 :  マーカー操作を返してほしい
+            MkrObj1 = Pmkr.LoadMarker(i + 1, Mn, opNop, R, X)
             '   プロット・マーカー
             If MkrObj0.Check Then
                 ' The point at the active frequency uses colour C and the other intermediate
@@ -471,7 +471,7 @@ Public Class Print_Chart
         ' With Sys.Point = 1 the loop does not run, and only point 0 is drawn here with the end
         ' symbol.
         i = Sys.Point - 1
-        MkrObj0 = Pmkr.LoadMarker(i, Mn, 255, R, X)      '   255 :  マーカー操作を返してほしい
+        MkrObj0 = Pmkr.LoadMarker(i, Mn, opNop, R, X)      '   255 :  マーカー操作を返してほしい
         If MkrObj0.Check Then
             ' マーカーのプロット
             PrnGraph.plotGMX(MkrObj0.Re, MkrObj0.Im, C, e)

@@ -42,25 +42,25 @@ Public Class Rotation
         Dim Util2 As UTL2 = New UTL2
         Dim f_tmp As Double
         Select Case ParamRotate.Mode
-            Case 4, 15
+            Case opSerialX, opPararelZ
                 ' Example: with Zo.Re = 50, one step is 5. Modes 14 and 5 use 1 / 50 / 10 = 0.002.
                 CounterConst = Zo.Re / 10
-            Case 14, 5
+            Case opPararelX, opSerialY
                 CounterConst = 1 / Zo.Re / 10
-            Case 21
+            Case opConnTL_m
                 If Re Then
                     CounterConst = Zo.Re / 10
                 Else
                     f_tmp = Sys.CenterFrq
                     CounterConst = Util2.Lamda(f_tmp) / 1000
                 End If
-            Case 22
+            Case opConnTL_l
                 If Re Then
                     CounterConst = Zo.Re / 10
                 Else
                     CounterConst = 1 / 200
                 End If
-            Case 23
+            Case opConnTL_d
                 If Re Then
                     CounterConst = Zo.Re / 10
                 Else
@@ -402,16 +402,16 @@ Public Class Rotation
         ' Parallel modes load the marker as an admittance (type 1); all other modes, including any
         ' not listed, load it as an impedance (type 0).
         Select Case ParamRotate.Mode
-            Case 22, 21, 23, 5
+            Case opConnTL_l, opConnTL_m, opConnTL_d, opSerialY
                 Type = 0
                 ' Modes 5 and 21 to 23 start Tmp(2) from Zo with its imaginary part cleared.
                 Mr_Smith_common.Tmp(2) = Zo
                 Mr_Smith_common.Tmp(2).Im = 0.0#
 
-            Case 13, 12, 11, 14, 15
+            Case opPararelC, opPararelL, opPararelR, opPararelX, opPararelZ
                 Type = 1
 
-            Case 3, 2, 1, 4
+            Case opSerialC, opSerialL, opSerialR, opSerialX
                 Type = 0
         End Select
 
@@ -440,7 +440,7 @@ Public Class Rotation
         EL.Im = Util1.KMG(ParamRotate.ElValue2)
         ' Type 1 saves the point as an admittance, matching how InitTmp loaded it for parallel
         ' modes. EL keeps both entered values with the marker.
-        Fm.SaveMarker(frq, Tmp(frq).Re, Tmp(frq).Im, 1, RotateMkr, ParamRotate.Mode, EL)
+        Fm.SaveMarker(frq, Tmp(frq).Re, Tmp(frq).Im, mkY, RotateMkr, ParamRotate.Mode, EL)
 
     End Sub
 
@@ -456,7 +456,7 @@ Public Class Rotation
         EL.Re = Util1.KMG(ParamRotate.ElValue)
         EL.Im = Util1.KMG(ParamRotate.ElValue2)
         ' Type 0 saves the point as an impedance.
-        Fm.SaveMarker(frq, Tmp(frq).Re, Tmp(frq).Im, 0, RotateMkr, ParamRotate.Mode, EL)
+        Fm.SaveMarker(frq, Tmp(frq).Re, Tmp(frq).Im, mkZ, RotateMkr, ParamRotate.Mode, EL)
 
     End Sub
 
@@ -604,40 +604,40 @@ Public Class Rotation
                 Call InitTmp(frq)
 
                 Select Case ParamRotate.Mode
-                    Case 4
+                    Case opSerialX
                         Dim Im As Double = Mr_Smith_common.Tmp(0).Im + Utl.KMG(.ElValue)
                         Call DrawSerial_jX(Activate, MainWindow, Im)
 
-                    Case 3
+                    Case opSerialC
                         Dim Im As Double = Mr_Smith_common.Tmp(0).Im + Sp.Xc_Bl(CenterFrq, Utl.KMG(.ElValue))
                         Call DrawSerial_jX(Activate, MainWindow, Im)
 
-                    Case 2
+                    Case opSerialL
                         Dim Im As Double = Mr_Smith_common.Tmp(0).Im + Sp.Xl_Bc(CenterFrq, Utl.KMG(.ElValue))
                         Call DrawSerial_jX(Activate, MainWindow, Im)
 
-                    Case 1
+                    Case opSerialR
                         Dim Re As Double = Mr_Smith_common.Tmp(0).Re + Utl.KMG(.ElValue)
                         Call DrawSerial_R(Activate, MainWindow, Re)
 
-                    Case 13
+                    Case opPararelC
                         Dim Im As Double = Mr_Smith_common.Tmp(0).Im + Sp.Xl_Bc(CenterFrq, Utl.KMG(.ElValue))
                         Call DrawParallel_jB(Activate, MainWindow, Im)
 
-                    Case 12
+                    Case opPararelL
                         Dim Im As Double = Mr_Smith_common.Tmp(0).Im + Sp.Xc_Bl(CenterFrq, Utl.KMG(.ElValue))
                         Call DrawParallel_jB(Activate, MainWindow, Im)
 
-                    Case 11
+                    Case opPararelR
                         ' A zero resistance makes this added conductance infinite.
                         Dim Re As Double = Mr_Smith_common.Tmp(0).Re + 1 / Utl.KMG(.ElValue)
                         Call DrawParallel_R(Activate, MainWindow, Re)
 
-                    Case 14
+                    Case opPararelX
                         Dim Im As Double = Mr_Smith_common.Tmp(0).Im + Utl.KMG(.ElValue)
                         Call DrawParallel_jB(Activate, MainWindow, Im)
 
-                    Case 5
+                    Case opSerialY
                         Dim Dx As Double
                         Dim Dy As Double
                         Call Sp.YtoZ(Utl.KMG(.ElValue), Utl.KMG(.ElValue2), Dx, Dy)
@@ -645,7 +645,7 @@ Public Class Rotation
                         Dim Im As Double = Mr_Smith_common.Tmp(0).Im + Dy
                         Call DrawSerial_Z(Activate, MainWindow, Re, Im)
 
-                    Case 15
+                    Case opPararelZ
 
                         Dim Dx As Double
                         Dim Dy As Double
@@ -654,13 +654,13 @@ Public Class Rotation
                         Dim Im As Double = Mr_Smith_common.Tmp(0).Im + Dy
                         Call DrawParallel_Y(Activate, MainWindow, Re, Im)
 
-                    Case 21
+                    Case opConnTL_m
                         Call DrawExtention(Activate, MainWindow, CenterFrq)
 
-                    Case 22
+                    Case opConnTL_l
                         Call DrawExtentionW(Activate, MainWindow, CenterFrq)
 
-                    Case 23
+                    Case opConnTL_d
                         Call DrawExtentionP(Activate, MainWindow, CenterFrq)
 
                 End Select

@@ -219,7 +219,7 @@ Public Class SetMarker
         Select Case Sts
             ' 100 takes the value under the mouse cursor, 101 an impedance, 102 an admittance, and
             ' 103 a reflection coefficient as magnitude and angle.
-            Case 100
+            Case opMouse
                 Zvalue.Visible = True
                 Zvalue.Enabled = True
 
@@ -238,15 +238,15 @@ Public Class SetMarker
 
                 ' Types 0 and 2 are displayed as type 0. Any other value leaves Dtp at 0.
                 Select Case Mr_Smith_common.MkrSetSts.MarkerType
-                    Case 0, 2
-                        Dtp = 0
-                    Case 1
-                        Dtp = 1
+                    Case chZ, chI
+                        Dtp = mkZ
+                    Case chY
+                        Dtp = mkY
                 End Select
                 Zvalue.Text = sys.GenMkrDispTxt(ZM, Dtp)
                 ' In mouse mode the prompt passed in is replaced, not extended.
                 Comment = "マウスカーソルの値をマーカに設定します"
-            Case 101
+            Case opRX
                 Zvalue.Visible = False
                 Zvalue.Enabled = False
 
@@ -261,7 +261,7 @@ Public Class SetMarker
                 Unit.Visible = True
                 Unit.Text = "Ω"
                 Comment = "インピーダンス" & Comment
-            Case 102
+            Case opGB
                 Zvalue.Visible = False
                 Zvalue.Enabled = False
 
@@ -276,7 +276,7 @@ Public Class SetMarker
                 Unit.Visible = True
                 Unit.Text = "S"
                 Comment = "アドミッタンス" & Comment
-            Case 103
+            Case opMagPhase
                 Zvalue.Visible = False
                 Zvalue.Enabled = False
 
@@ -322,7 +322,7 @@ Public Class SetMarker
         End If
 
         ' A mouse value always applies to the selected frequencies and then closes the dialog.
-        If Mr_Smith_common.MkrSetSts.Command = 100 Then
+        If Mr_Smith_common.MkrSetSts.Command = opMouse Then
             SetNextMkr = True : CouseSts = True
         ElseIf Mr_Smith_common.Sys.FrqSweep = False Then
 
@@ -359,14 +359,14 @@ Public Class SetMarker
         If SetNextMkr = True Then
 
             Select Case Mr_Smith_common.MkrSetSts.Command
-                Case 100
+                Case opMouse
                     Select Case Mr_Smith_common.MkrSetSts.MarkerType
-                        Case 0
-                            mtp = 0
-                        Case 1
-                            mtp = 1
-                        Case 2
-                            mtp = 0
+                        Case chZ
+                            mtp = mkZ
+                        Case chY
+                            mtp = mkY
+                        Case chI
+                            mtp = mkZ
                     End Select
                     ntp = 0
 
@@ -375,18 +375,18 @@ Public Class SetMarker
                     ' The cursor position is held as a reflection coefficient and is converted to
                     ' impedance before saving.
                     sys.GammatoZ(reZ, imZ, rZ, iZ)
-                Case 101
-                    mtp = 0
+                Case opRX
+                    mtp = mkZ
                     ntp = 0
                     rZ = utl.KMG(ZRe.Text)
                     iZ = utl.KMG(ZIm.Text)
-                Case 102
-                    mtp = 1
+                Case opGB
+                    mtp = mkY
                     ntp = 0
                     rZ = utl.KMG(ZRe.Text)
                     iZ = utl.KMG(ZIm.Text)
-                Case 103
-                    mtp = 2
+                Case opMagPhase
+                    mtp = mkS
                     ntp = 0
                     rZ = utl.KMG(ZRe.Text)
                     iZ = utl.KMG(ZIm.Text)
@@ -476,7 +476,7 @@ Public Class SetMarker
 
         ' A mouse value always applies to every frequency, so any click restores the full
         ' selection.
-        If Mr_Smith_common.MkrSetSts.Command = 100 Then
+        If Mr_Smith_common.MkrSetSts.Command = opMouse Then
             Beep()
             Call SelectAllFrequency()
             OK_button.Focus()
@@ -505,32 +505,32 @@ Public Class SetMarker
         ' entry. Empty boxes only beep.
         If KoA = False Then
             Select Case Mr_Smith_common.MkrSetSts.Command
-                Case 100
+                Case opMouse
                     Select Case Mr_Smith_common.MkrSetSts.MarkerType
-                        Case 0
-                            mtp = 0
-                        Case 1
-                            mtp = 1
-                        Case 2
-                            mtp = 0
+                        Case chZ
+                            mtp = mkZ
+                        Case chY
+                            mtp = mkY
+                        Case chI
+                            mtp = mkZ
                     End Select
                     ntp = 0
 
                     reZ = Mr_Smith_common.MkrSetSts.MousePoint.Re
                     imZ = Mr_Smith_common.MkrSetSts.MousePoint.Im
                     sys.GammatoZ(reZ, imZ, rZ, iZ)
-                Case 101
-                    mtp = 0
+                Case opRX
+                    mtp = mkZ
                     ntp = 0
                     rZ = utl.KMG(ZRe.Text)
                     iZ = utl.KMG(ZIm.Text)
-                Case 102
-                    mtp = 1
+                Case opGB
+                    mtp = mkY
                     ntp = 0
                     rZ = utl.KMG(ZRe.Text)
                     iZ = utl.KMG(ZIm.Text)
-                Case 103
-                    mtp = 2
+                Case opMagPhase
+                    mtp = mkS
                     ntp = 0
                     rZ = utl.KMG(ZRe.Text)
                     iZ = utl.KMG(ZIm.Text)

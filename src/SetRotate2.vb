@@ -198,10 +198,10 @@ Public Class SetRotate2
         ' Modes other than 5 and 15 leave the scroll bars and text boxes at their designer
         ' defaults.
         Select Case ParamRotate.Mode
-            Case 5
+            Case opSerialY
                 InitScrollX()
                 InitRotateFormSY()
-            Case 15
+            Case opPararelZ
                 InitScrollX()
                 InitRotateFormPZ()
         End Select

@@ -5,12 +5,12 @@ Public Class SetSWR
         Me.Location = New Point(DialogPosition.x, DialogPosition.y)
 
         Select Case OptMenu.Mode
-            Case 5
+            Case CsrSWR
                 Me.Text = "Constant SWR circle"
                 SWRValueTitle.Text = "SWR value"
                 SWRValue.Text = "1"
                 InitScrollSWR()
-            Case 6
+            Case CsrQ
                 Me.Text = "Constant Q factor line"
                 SWRValueTitle.Text = "Q factor"
                 SWRValue.Text = "1"
@@ -30,12 +30,12 @@ Public Class SetSWR
         Value = U.KMG(SWRValue.Text)
 
         Select Case OptMenu.Mode
-            Case 5
+            Case CsrSWR
                 If Value < 1 Then
                     Beep()
                     Value = 1
                 End If
-            Case 6
+            Case CsrQ
                 If Value < 0 Then
                     Beep()
                     Value = 0
@@ -67,12 +67,12 @@ Public Class SetSWR
         Value = U.KMG(SWRValue.Text)
 
         Select Case OptMenu.Mode
-            Case 5
+            Case CsrSWR
                 If Value < 1 Then
                     Beep()
                     Value = 1
                 End If
-            Case 6
+            Case CsrQ
                 If Value < 0 Then
                     Beep()
                     Value = 0
@@ -153,11 +153,11 @@ Public Class SetSWR
     Private Sub InitScrollSWR()
 
         Select Case OptMenu.Mode
-            Case 5
+            Case CsrSWR
                 ' Range -1000..-1 covers values 0.1 to 100 in steps of 0.1.
                 VScroll1.Maximum = -1
                 VScroll1.Minimum = -1000
-            Case 6
+            Case CsrQ
                 VScroll1.Maximum = -1
                 VScroll1.Minimum = -1000
         End Select
