@@ -108,7 +108,7 @@ Partial Public Class Mr_Smith
 		PrintPreview.Enabled = Enable.File.Preview
 		HardCopy.Enabled = Enable.File.Print
 		ImportMkr.Enabled = Enable.File.ImportMkr
-		ImoprtCsr.Enabled = Enable.File.ImportCsr
+		ImportCsr.Enabled = Enable.File.ImportCsr
 
 
 		Pset_Z.Enabled = Enable.Marker.Impedance

@@ -21,7 +21,7 @@ Partial Public Class Mr_Smith
         Me.InportMagPhase = New System.Windows.Forms.MenuItem
         Me.InportReIm = New System.Windows.Forms.MenuItem
         Me.InportZ = New System.Windows.Forms.MenuItem
-        Me.ImoprtCsr = New System.Windows.Forms.MenuItem
+        Me.ImportCsr = New System.Windows.Forms.MenuItem
         Me.ImportCsrMagPhs = New System.Windows.Forms.MenuItem
         Me.ImportCsrReIm = New System.Windows.Forms.MenuItem
         Me.ImportCsrZ = New System.Windows.Forms.MenuItem
@@ -44,7 +44,7 @@ Partial Public Class Mr_Smith
         Me.PararelElement = New System.Windows.Forms.MenuItem
         Me.Rotate_PX = New System.Windows.Forms.MenuItem
         Me.MenuItem7 = New System.Windows.Forms.MenuItem
-        Me.Rotare_PC = New System.Windows.Forms.MenuItem
+        Me.Rotate_PC = New System.Windows.Forms.MenuItem
         Me.Rotate_PL = New System.Windows.Forms.MenuItem
         Me.Rotate_PR = New System.Windows.Forms.MenuItem
         Me.ComplexElement = New System.Windows.Forms.MenuItem
@@ -197,7 +197,7 @@ Partial Public Class Mr_Smith
         'MenuItem9
         '
         Me.MenuItem9.Index = 9
-        Me.MenuItem9.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.ImportMkr, Me.ImoprtCsr})
+        Me.MenuItem9.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.ImportMkr, Me.ImportCsr})
         Me.MenuItem9.Text = "インポート"
         '
         'ImportMkr
@@ -221,11 +221,11 @@ Partial Public Class Mr_Smith
         Me.InportZ.Index = 2
         Me.InportZ.Text = "R+jX"
         '
-        'ImoprtCsr
+        'ImportCsr
         '
-        Me.ImoprtCsr.Index = 1
-        Me.ImoprtCsr.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.ImportCsrMagPhs, Me.ImportCsrReIm, Me.ImportCsrZ})
-        Me.ImoprtCsr.Text = "カーソルデータ"
+        Me.ImportCsr.Index = 1
+        Me.ImportCsr.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.ImportCsrMagPhs, Me.ImportCsrReIm, Me.ImportCsrZ})
+        Me.ImportCsr.Text = "カーソルデータ"
         '
         'ImportCsrMagPhs
         '
@@ -331,7 +331,7 @@ Partial Public Class Mr_Smith
         'PararelElement
         '
         Me.PararelElement.Index = 1
-        Me.PararelElement.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.Rotate_PX, Me.MenuItem7, Me.Rotare_PC, Me.Rotate_PL, Me.Rotate_PR})
+        Me.PararelElement.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.Rotate_PX, Me.MenuItem7, Me.Rotate_PC, Me.Rotate_PL, Me.Rotate_PR})
         Me.PararelElement.Text = "Parallel element"
         '
         'Rotate_PX
@@ -344,10 +344,10 @@ Partial Public Class Mr_Smith
         Me.MenuItem7.Index = 1
         Me.MenuItem7.Text = "-"
         '
-        'Rotare_PC
+        'Rotate_PC
         '
-        Me.Rotare_PC.Index = 2
-        Me.Rotare_PC.Text = "parallel C"
+        Me.Rotate_PC.Index = 2
+        Me.Rotate_PC.Text = "parallel C"
         '
         'Rotate_PL
         '

@@ -225,7 +225,7 @@ Partial Public Class Mr_Smith
         RotateReturnProcess() 'ECL実行後の処理
     End Sub
 
-    Private Sub Rotare_PC_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Rotare_PC.Click
+    Private Sub Rotate_PC_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Rotate_PC.Click
         Dim SetRotateForm As New SetRotate
         Dim ChkMkIdx As New Mr_Smith_Marker
         Dim Msgtxt As String

@@ -28,7 +28,7 @@ Partial Class Mr_Smith
     Friend WithEvents Rotate_SR As System.Windows.Forms.MenuItem
     Friend WithEvents PararelElement As System.Windows.Forms.MenuItem
     Friend WithEvents Rotate_PX As System.Windows.Forms.MenuItem
-    Friend WithEvents Rotare_PC As System.Windows.Forms.MenuItem
+    Friend WithEvents Rotate_PC As System.Windows.Forms.MenuItem
     Friend WithEvents Rotate_PL As System.Windows.Forms.MenuItem
     Friend WithEvents Rotate_PR As System.Windows.Forms.MenuItem
     Friend WithEvents ComplexElement As System.Windows.Forms.MenuItem

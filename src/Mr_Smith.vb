@@ -69,7 +69,7 @@ Partial Public Class Mr_Smith
     Friend WithEvents ImportCsrZ As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem5 As System.Windows.Forms.MenuItem
     Friend WithEvents EraseImportCsr As System.Windows.Forms.MenuItem
-    Friend WithEvents ImoprtCsr As System.Windows.Forms.MenuItem
+    Friend WithEvents ImportCsr As System.Windows.Forms.MenuItem
     Friend WithEvents ImportMkr As System.Windows.Forms.MenuItem
     Friend WithEvents ConjugatePoint As System.Windows.Forms.MenuItem
     Friend WithEvents EraseConj As System.Windows.Forms.MenuItem

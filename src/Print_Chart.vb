@@ -226,7 +226,7 @@ Public Class Print_Chart
     Private Sub TraceLDmarker(ByVal fn As Short, ByVal Mn As Integer, ByVal e As PrintPageEventArgs)
         Dim Obj As New Mr_Smith_common
         Dim Mkr As New Mr_Smith_Marker
-        Dim ZYConvert As New UTL2
+        Dim Util2 As New UTL2
         Dim PrnGraph As New Print_Graph
 
         Dim SourceZ As COMPLEX
@@ -258,9 +258,9 @@ Public Class Print_Chart
             Frq1 = frequency(fn)
             PhaseL = Mr_Smith_common.Mkr(fn, Mn).OpeParam.Im
             ' The stored phase in degrees is scaled by the wavelength at Active_frq. For example,
-            ' 90 degrees gives a quarter of ZYConvert.Lamda(Lam0), while the line itself is
+            ' 90 degrees gives a quarter of Util2.Lamda(Lam0), while the line itself is
             ' plotted at frequency(fn).
-            L0 = ZYConvert.Lamda(Lam0) * PhaseL / 360.0
+            L0 = Util2.Lamda(Lam0) * PhaseL / 360.0
 
             ' Rline1 Line Length L0 Electric longth
             PrnGraph.plotLine(True, SourceZ, ResultZ, InputY, L0, Frq1, 400, Mn, 1, e)
@@ -315,7 +315,7 @@ Public Class Print_Chart
     Private Sub TraceLWmarker(ByVal fn As Short, ByVal Mn As Integer, ByVal e As PrintPageEventArgs)
         Dim Obj As New Mr_Smith_common
         Dim Mkr As New Mr_Smith_Marker
-        Dim ZYConvert As New UTL2
+        Dim Util2 As New UTL2
         Dim PrnGraph As New Print_Graph
 
         Dim SourceZ As COMPLEX
@@ -345,8 +345,8 @@ Public Class Print_Chart
             Frq1 = frequency(fn)
             LineLength = Mr_Smith_common.Mkr(fn, Mn).OpeParam.Im
             ' The stored length is a multiple of the wavelength at Active_frq. For example, 0.25
-            ' gives a quarter of ZYConvert.Lamda(Lam0).
-            L0 = LineLength * ZYConvert.Lamda(Lam0)
+            ' gives a quarter of Util2.Lamda(Lam0).
+            L0 = LineLength * Util2.Lamda(Lam0)
 
             ' Rline1 Line Length L0 Electric longth
             PrnGraph.plotLine(True, SourceZ, ResultZ, InputY, L0, Frq1, 400, Mn, 1, e)

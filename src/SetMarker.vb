@@ -1,7 +1,7 @@
 Public Class SetMarker
     Private Sub SetMarker_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
         'ダイアログデータ呼び出し
-        Dim sys As New Mr_Smith_common
+        Dim cmn As New Mr_Smith_common
         ' Instances are created only to call their methods; the marker state itself is held in
         ' shared members of Mr_Smith_common.
         Dim MSmith_Marker As New Mr_Smith_Marker
@@ -106,7 +106,7 @@ Public Class SetMarker
     ''' decides whether OK may be pressed.
     ''' </summary>
     Private Sub RepeatMarkerSetting()
-        Dim sys As New Mr_Smith_common
+        Dim cmn As New Mr_Smith_common
         Dim MSmith_Marker As New Mr_Smith_Marker
         Dim utl As New UTL1
         Dim Sts As MarkerSettingStatus = Mr_Smith_common.MkrSetSts
@@ -176,7 +176,7 @@ Public Class SetMarker
     End Sub
 
     Private Function GenFrequencyTextData(i As Integer, Mchk As Boolean) As String
-        Dim sys As New Mr_Smith_common
+        Dim cmn As New Mr_Smith_common
         Dim Z As COMPLEX
 
         Z.Re = Mr_Smith_common.Mkr(i, Mr_Smith_common.ActiveMarker).Re
@@ -189,7 +189,7 @@ Public Class SetMarker
         ElseIf Unset = False Then
             GenFrequencyTextData = "not set"
         Else
-            GenFrequencyTextData = sys.GenMkrDispTxt(Z, tp)
+            GenFrequencyTextData = cmn.GenMkrDispTxt(Z, tp)
         End If
 
     End Function
@@ -210,7 +210,7 @@ Public Class SetMarker
     ''' </summary>
     Private Sub InitMarkerSettingTxtBox(Comment As String)
         'インピーダンススミスチャートの場合の初期設定
-        Dim sys As New Mr_Smith_common
+        Dim cmn As New Mr_Smith_common
         Dim utl As New UTL1
         Dim ZM As COMPLEX
         Dim Dtp As Integer
@@ -243,7 +243,7 @@ Public Class SetMarker
                     Case chY
                         Dtp = mkY
                 End Select
-                Zvalue.Text = sys.GenMkrDispTxt(ZM, Dtp)
+                Zvalue.Text = cmn.GenMkrDispTxt(ZM, Dtp)
                 ' In mouse mode the prompt passed in is replaced, not extended.
                 Comment = "マウスカーソルの値をマーカに設定します"
             Case opRX
@@ -299,7 +299,7 @@ Public Class SetMarker
 
     Private Sub OK_button_Click(sender As System.Object, e As System.EventArgs) Handles OK_button.Click
         'ダイアログ OK ボタンがクリックされた時の処理
-        Dim sys As New Mr_Smith_common
+        Dim cmn As New Mr_Smith_common
         Dim utl As New UTL1
         Dim MSmith_Marker As New Mr_Smith_Marker
         Dim Mchk As Boolean = MSmith_Marker.ChkAllFrqMkrSetting()
@@ -374,7 +374,7 @@ Public Class SetMarker
                     imZ = Mr_Smith_common.MkrSetSts.MousePoint.Im
                     ' The cursor position is held as a reflection coefficient and is converted to
                     ' impedance before saving.
-                    sys.GammatoZ(reZ, imZ, rZ, iZ)
+                    cmn.GammatoZ(reZ, imZ, rZ, iZ)
                 Case opRX
                     mtp = mkZ
                     ntp = 0
@@ -472,7 +472,7 @@ Public Class SetMarker
     End Sub
 
     Private Sub frequency_MouseClick(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles frequency.MouseClick
-        Dim sys As New Mr_Smith_common
+        Dim cmn As New Mr_Smith_common
 
         ' A mouse value always applies to every frequency, so any click restores the full
         ' selection.
@@ -487,7 +487,7 @@ Public Class SetMarker
 
     End Sub
     Private Sub SET_Button_Click(sender As Object, e As EventArgs) Handles SET_Button.Click
-        Dim sys As New Mr_Smith_common
+        Dim cmn As New Mr_Smith_common
         Dim utl As New UTL1
         Dim MSmith_Marker As New Mr_Smith_Marker
         Dim kV As Integer
@@ -518,7 +518,7 @@ Public Class SetMarker
 
                     reZ = Mr_Smith_common.MkrSetSts.MousePoint.Re
                     imZ = Mr_Smith_common.MkrSetSts.MousePoint.Im
-                    sys.GammatoZ(reZ, imZ, rZ, iZ)
+                    cmn.GammatoZ(reZ, imZ, rZ, iZ)
                 Case opRX
                     mtp = mkZ
                     ntp = 0

@@ -202,7 +202,7 @@ Public Class SetRotate3
     ''' </summary>
     Private Sub ResetScrollZL()
         Dim rot1 As New Rotation
-        Dim mr_smith1 As New Mr_Smith_common
+        Dim cmn As New Mr_Smith_common
         Dim util1 As New UTL1
         Dim vStr As String = ElementValueZL.Text
         Dim sbValue1 As Integer
@@ -211,14 +211,14 @@ Public Class SetRotate3
         rot1.SetCountSTD2(vStr, sbValue1)
         ' Setting Value outside Minimum..Maximum raises ArgumentOutOfRangeException, so the result
         ' of InvScroll must fall inside the bar's limits.
-        sbValue1 = mr_smith1.InvScroll(sbValue1, VScroll1.Maximum, VScroll1.Minimum)
+        sbValue1 = cmn.InvScroll(sbValue1, VScroll1.Maximum, VScroll1.Minimum)
         VScroll1.Value = sbValue1
         ElementValueZL.Text = vStr
 
     End Sub
     Private Sub ResetScrollLn()
         Dim rot1 As New Rotation
-        Dim mr_smith1 As New Mr_Smith_common
+        Dim cmn As New Mr_Smith_common
         Dim util1 As New UTL1
         Dim vStr As String
 
@@ -241,7 +241,7 @@ Public Class SetRotate3
                 rot1.SetCountLnp(vStr, sbValue3)
         End Select
 
-        sbValue3 = mr_smith1.InvScroll(sbValue3, VScroll2.Maximum, VScroll2.Minimum)
+        sbValue3 = cmn.InvScroll(sbValue3, VScroll2.Maximum, VScroll2.Minimum)
         sbValue2 = CInt(sbValue3)
 
         VScroll2.Value = sbValue2
@@ -253,11 +253,11 @@ Public Class SetRotate3
         ' スクロールバー１につながるテキストボックスの値を更新する。
         Dim deg2 As Double
         Dim rot1 As New Rotation 'クラス　作成
-        Dim mr_smith1 As New Mr_Smith_common
+        Dim cmn As New Mr_Smith_common
         Dim util1 As New UTL1
         ' Frag is False only while the text box is being rewritten from the scroll bar.
         ParamRotate.Frag = False
-        Dim sbValue As Integer = mr_smith1.InvScroll(e.NewValue, VScroll1.Maximum, VScroll1.Minimum)
+        Dim sbValue As Integer = cmn.InvScroll(e.NewValue, VScroll1.Maximum, VScroll1.Minimum)
         ' The impedance cannot go below zero. Both the value and the thumb are forced to 0, so the
         ' negative half of the range set in InitScroll is never reached by scrolling.
         If sbValue < 0 Then
@@ -273,7 +273,7 @@ Public Class SetRotate3
     Private Sub VScroll2_Scroll(sender As System.Object, e As System.Windows.Forms.ScrollEventArgs) Handles VScroll2.Scroll
         Dim deg1 As Double
         Dim rot1 As New Rotation 'クラス　作成
-        Dim mr_smith1 As New Mr_Smith_common
+        Dim cmn As New Mr_Smith_common
         Dim util1 As New UTL1
         Dim sbValue3 As Integer
 
@@ -282,7 +282,7 @@ Public Class SetRotate3
         Const ModeDegree As Integer = 23 'Deg
 
         ParamRotate.Frag = False
-        sbValue3 = mr_smith1.InvScroll(e.NewValue, VScroll2.Maximum, VScroll2.Minimum)
+        sbValue3 = cmn.InvScroll(e.NewValue, VScroll2.Maximum, VScroll2.Minimum)
 
         Select Case ParamRotate.Mode
             Case ModeElectricLength
@@ -301,10 +301,10 @@ Public Class SetRotate3
             Case ModeDegree
                 If sbValue3 < -180 Then
                     sbValue3 = -180
-                    e.NewValue = mr_smith1.InvScroll(-180, VScroll2.Maximum, VScroll2.Minimum)
+                    e.NewValue = cmn.InvScroll(-180, VScroll2.Maximum, VScroll2.Minimum)
                 ElseIf sbValue3 > 180 Then
                     sbValue3 = 180
-                    e.NewValue = mr_smith1.InvScroll(180, VScroll2.Maximum, VScroll2.Minimum)
+                    e.NewValue = cmn.InvScroll(180, VScroll2.Maximum, VScroll2.Minimum)
                 End If
 
         End Select
@@ -333,7 +333,7 @@ Public Class SetRotate3
 
         Dim n1 As Double
         Dim util1 As New UTL1
-        Dim mr_smith1 As New Mr_Smith_common
+        Dim cmn As New Mr_Smith_common
         n1 = util1.KMG(ElementValueLn.Text)
         Select Case ParamRotate.Mode
             Case ModeElectricLength
@@ -350,14 +350,14 @@ Public Class SetRotate3
                 Const c180 As Double = 180.0
                 If n1 < -c180 Then
                     ElementValueLn.Text = util1.GMK(-c180)
-                    VScroll2.Value = mr_smith1.InvScroll(-180, VScroll2.Maximum, VScroll2.Minimum)
+                    VScroll2.Value = cmn.InvScroll(-180, VScroll2.Maximum, VScroll2.Minimum)
                     ' After clamping to -180 the upper check cannot apply, so the handler returns
                     ' at once.
                     Exit Sub
                 End If
                 If n1 > c180 Then
                     ElementValueLn.Text = util1.GMK(c180)
-                    VScroll2.Value = mr_smith1.InvScroll(180, VScroll2.Maximum, VScroll2.Minimum)
+                    VScroll2.Value = cmn.InvScroll(180, VScroll2.Maximum, VScroll2.Minimum)
                 End If
         End Select
 

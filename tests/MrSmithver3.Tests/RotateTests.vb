@@ -61,7 +61,7 @@ Public Class RotateTests
                                     d.SetButton.PerformClick()
                                     d.CloseButton.PerformClick()
                                 End Sub)
-        Ui.Run(Sub() m.Rotare_PC.PerformClick())
+        Ui.Run(Sub() m.Rotate_PC.PerformClick())
         Ui.Answer(Of SetRotate)(Sub(d)
                                     d.ElementValue.Text = "50"
                                     d.SetButton.PerformClick()
