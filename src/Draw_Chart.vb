@@ -51,7 +51,6 @@ Friend Class Draw_Chart
     End Sub
 
     Friend Sub DrawCircle()
-        Dim U As Mr_Smith_common = New Mr_Smith_common
         Dim MkrSub As New Mr_Smith_Marker
         Dim frq As Integer = Active_frq
         Dim Re1, Re1_, Im1, Im1_, Ro, Co, Re3, Im3 As Double
@@ -59,7 +58,6 @@ Friend Class Draw_Chart
         Dim i As Integer
         Dim i1 As Short
         With Smith_Chart
-            Dim cal As New CalComp ' カルコンプ変換式のオブジェクト
             ' The cursor ranges scale with the reference resistance. With Zo.Re = 50, resistance
             ' cursors span ±2500 and susceptance cursors span ±1.
             Re1 = -Zo.Re * 50 : Re1_ = Zo.Re * 50
@@ -200,7 +198,6 @@ Friend Class Draw_Chart
         Mr_Smith.MaskRedraw = False
     End Sub
     Private Sub TraceLDmarker(ByVal fn As Short, ByVal Mn As Integer)
-        Dim U As New Mr_Smith_common
         Dim Mkr As New Mr_Smith_Marker
         Dim UTL2 As New UTL2
         Dim Start_Point, OpeParam, End_Point As New COMPLEX
@@ -224,7 +221,6 @@ Friend Class Draw_Chart
         End With
     End Sub
     Private Sub TraceLMmarker(ByVal fn As Short, ByVal Mn As Integer)
-        Dim U As New Mr_Smith_common
         Dim Mkr As New Mr_Smith_Marker
         Dim Start_Point, OpeParam, End_Point As New COMPLEX
         Dim SW As Integer = 0
@@ -246,7 +242,6 @@ Friend Class Draw_Chart
         End With
     End Sub
     Private Sub TraceLWmarker(ByVal fn As Short, ByVal Mn As Integer)
-        Dim U As New Mr_Smith_common
         Dim Mkr As New Mr_Smith_Marker
         Dim UTL2 As New UTL2
         Dim Start_Point, OpeParam, End_Point As New COMPLEX
@@ -319,7 +314,6 @@ Friend Class Draw_Chart
         End If
     End Sub
     Private Sub PrintNewMarker(ByVal i As Integer)
-        Dim pl As New Plot_Graph
         Dim Mkr As New Mr_Smith_Marker
         Dim frq As Integer = Active_frq
         Dim Re, Im As Double
@@ -328,7 +322,6 @@ Friend Class Draw_Chart
         End If
     End Sub
     Private Sub TraceFrqLocus(ByVal Mn As Integer, ByVal C As Integer)
-        Dim U As New Mr_Smith_common
         Dim Mkr As New Mr_Smith_Marker
         With Smith_Chart
             Dim ActiveMkr As Integer = LastMarker
@@ -384,7 +377,6 @@ Friend Class Draw_Chart
         End With
     End Sub
     Private Sub TraceZmarker(ByVal fn As Integer, ByVal Mn As Integer)
-        Dim U As New Mr_Smith_common
         Dim Mkr As New Mr_Smith_Marker
         With Smith_Chart
             Dim mkrRec As Marker
@@ -416,7 +408,6 @@ Friend Class Draw_Chart
     Private Sub CircleQ(ByVal QF As Double, ByVal c As Integer)
         Dim bz, r, rz, rz_ As Double
         Dim P As New Plot_Graph
-        Dim U As New Mr_Smith_common
         r = 0 : rz_ = 0
         For s As Integer = -2 To 3
             For t As Integer = 1 To 89 Step 2

@@ -53,7 +53,6 @@ Partial Public Class Mr_Smith
 
 	Private Sub RotateReturnProcess()
 
-		Dim Marker As New Mr_Smith_Marker
 
 		MainWindow.Refresh()
 		RenewalMarkerList()
@@ -383,7 +382,6 @@ Partial Public Class Mr_Smith
 	End Function
 
     Private Sub Option1_Click()
-        Dim GM As New Mr_Smith_common
         Dim Marker As New Mr_Smith_Marker
         Dim utl As New UTL1
         Dim dbRe, dbIm As Double
@@ -507,10 +505,7 @@ Partial Public Class Mr_Smith
 
     Private Sub ReadOutMkrSave(ByVal MouseX As Integer, ByVal MouseY As Integer)
 
-        Dim GM As New Mr_Smith_common
-        Dim MKR As New Mr_Smith_Marker
         Dim SmithPlot As Plot_Graph = Smith_Chart
-        Dim Chart As New Draw_Chart
         Dim gamRe, gamIm As Double
 
         gamIm = MouseY
@@ -877,7 +872,6 @@ Partial Public Class Mr_Smith
     Private Sub PrintDocument1_PrintPage(sender As Object, e As Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
 
         Dim Chart As New Print_Chart
-        Dim GM As New Mr_Smith_common
         Dim PrintAriaPosition As Rectangle
         Dim PrintStartPointXd As Double
         Dim PrintStartPointYd As Double

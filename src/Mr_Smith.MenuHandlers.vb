@@ -96,7 +96,6 @@ Partial Public Class Mr_Smith
 
     '-------------------------------------　マーカの編集------------------------------------
     Private Sub Edit_Marker_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Edit_Marker.Click
-        Dim MarkerObj As New Mr_Smith_Marker
         Dim SysP As Integer
         Dim MyMessage As String
 
@@ -354,7 +353,6 @@ Partial Public Class Mr_Smith
     ''' Returns False with a beep when the table is full.
     ''' </summary>
     Private Function CircleMain(ByVal CircleMode As Integer) As Boolean
-        Dim Chart As New Draw_Chart
         Dim Mk As New Mr_Smith_common
         Dim OperandVal As COMPLEX
         Dim CsrParam As CursorStatus
@@ -595,7 +593,6 @@ Partial Public Class Mr_Smith
     '-------------------------------------　SWR円カーソルの設定　half Z　------------------------------------
     Private Sub DrawSWRCircle_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DrawSWRCircle.Click
         Dim SetSWR As New SetSWR
-        Dim Chart As New Draw_Chart
         Dim MaxC As Integer
         Dim Idx As Integer
 
@@ -627,7 +624,6 @@ Partial Public Class Mr_Smith
     '-------------------------------------　SWR円カーソルの消去　half Z　------------------------------------
     Private Sub EraseSWRCircle_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles EraseSWRCircle.Click
         Dim EraseSWR As New EraseSWR
-        Dim Chart As New Draw_Chart
         Dim MaxC As Integer 'カーソルの最大数
 
         ' The enable state is based on the count left after the dialog's erases.
@@ -648,7 +644,6 @@ Partial Public Class Mr_Smith
     '-------------------------------------　カーソル（等Q円）の描画　-------------------------------------
     Private Sub DrawQcursor_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DrawQcursor.Click
         Dim SetSWR As New SetSWR
-        Dim Chart As New Draw_Chart
         Dim Tmp As Integer 'カーサの数
         Dim MaxC As Integer 'カーソルの最大数
 
@@ -677,7 +672,6 @@ Partial Public Class Mr_Smith
     '-------------------------------------　カーソル（等Q円）の消去　------------------------------------
     Private Sub EraseQcursor_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles EraseQcursor.Click
         Dim EraseSWR As New EraseSWR
-        Dim Chart As New Draw_Chart
         Dim MaxC As Integer 'カーソルの最大数
 
         MaxC = 128
@@ -696,7 +690,6 @@ Partial Public Class Mr_Smith
     '-------------------------------------　importカーソルの消去　------------------------------------
     Private Sub EraseImportCsr_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles EraseImportCsr.Click
         Dim EraseSWR As New EraseSWR
-        Dim Chart As New Draw_Chart
         Dim MaxC As Integer 'カーソルの最大数
 
         MaxC = 128

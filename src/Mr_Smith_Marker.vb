@@ -10,7 +10,6 @@ Public Class Mr_Smith_Marker
 
         ' Returns True only when the table is not clear and every sweep point has the last slot
         ' set. With Sys.Point = 0 and a table that is not clear, it is True.
-        Dim Mkr As New Mr_Smith_Marker
         Dim Frqn As Integer
 
         If MkrSetSts.Clear = False Then
@@ -37,7 +36,6 @@ Public Class Mr_Smith_Marker
     '
     Friend Function ChkFrqMkrNotSetting() As Boolean
 
-        Dim Mkr As New Mr_Smith_Marker
         Dim Frqn As Integer
 
         ' ORs the last slot over all points, then negates. The result is True only when no point
@@ -273,7 +271,6 @@ Public Class Mr_Smith_Marker
                                  ByVal Operate As Integer,
                                   ByVal OpeParam As COMPLEX)
         Dim cParam As New Mr_Smith_common
-        Dim Mkr As New Mr_Smith_Marker
         Dim _Re As Double
         Dim _Im As Double
         Dim Work As Double
@@ -334,7 +331,6 @@ Public Class Mr_Smith_Marker
                                  ByVal Operate As Integer,
                                   ByVal OpeParam As COMPLEX)
         Dim cParam As New Mr_Smith_common
-        Dim Mkr As New Mr_Smith_Marker
         Dim _Re As Double
         Dim _Im As Double
         Dim Work As Double

@@ -352,7 +352,6 @@ flgFALSE:
         Dim Mr As New Mr_Smith_common
         Dim mks As New Mr_Smith_Marker
         Dim utl1_0 As New UTL1
-        Dim utl2_0 As New UTL2
         Dim cal As New CalComp
         Dim MkT As Marker
         Dim Z As COMPLEX
@@ -414,7 +413,6 @@ flgFALSE:
         Dim Mr As New Mr_Smith_common
         Dim mks As New Mr_Smith_Marker
         Dim utl1_0 As New UTL1
-        Dim utl2_0 As New UTL2
         Dim cal As New CalComp
         Dim MkT As Marker
         Dim Z As COMPLEX

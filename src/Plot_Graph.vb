@@ -288,7 +288,6 @@ Class Plot_Graph
     ''' </summary>
     Friend Sub markNO(ByRef MainWindow As PictureBox, ByVal X As Double, ByVal Y As Double, ByVal frq As Integer, ByVal no As Integer, ByVal TxtMode As Integer)
 
-        Dim i As New Mr_Smith_common
         Dim MyCurve As System.Drawing.Graphics 'Graphicsオブジェクト
         Dim x1, y1 As Single
         MyCurve = MainWindow.CreateGraphics()  'PictureBoxコントロールのGraphicsオブジェクトを作成

@@ -63,7 +63,6 @@ Public Class Print_Chart
 
     Friend Sub DrawCircle(ByVal e As PrintPageEventArgs)
 
-        Dim Obj As New Mr_Smith_common
         Dim Mkr As New Mr_Smith_Marker
         Dim PrnGraph As New Print_Graph
 
@@ -224,7 +223,6 @@ Public Class Print_Chart
 
 
     Private Sub TraceLDmarker(ByVal fn As Short, ByVal Mn As Integer, ByVal e As PrintPageEventArgs)
-        Dim Obj As New Mr_Smith_common
         Dim Mkr As New Mr_Smith_Marker
         Dim Util2 As New UTL2
         Dim PrnGraph As New Print_Graph
@@ -276,7 +274,6 @@ Public Class Print_Chart
     End Sub
 
     Private Sub TraceLMmarker(ByVal fn As Short, ByVal Mn As Integer, ByVal e As PrintPageEventArgs)
-        Dim Obj As New Mr_Smith_common
         Dim Mkr As New Mr_Smith_Marker
         Dim PrnGraph As New Print_Graph
 
@@ -313,7 +310,6 @@ Public Class Print_Chart
     End Sub
 
     Private Sub TraceLWmarker(ByVal fn As Short, ByVal Mn As Integer, ByVal e As PrintPageEventArgs)
-        Dim Obj As New Mr_Smith_common
         Dim Mkr As New Mr_Smith_Marker
         Dim Util2 As New UTL2
         Dim PrnGraph As New Print_Graph
@@ -427,7 +423,6 @@ Public Class Print_Chart
     '   周波数掃引モードのとき Frequency Locus を描く
     '*----------------------------------------------------
     Private Sub TraceFrqLocus(ByVal Mn As Integer, ByVal C As Integer, ByVal e As PrintPageEventArgs)
-        Dim Obj As New Mr_Smith_common
         Dim Pmkr As New Mr_Smith_Marker
         Dim PrnGraph As New Print_Graph
         Dim LastPtr As Integer
@@ -516,7 +511,6 @@ Public Class Print_Chart
     End Sub
 
     Private Sub TraceZmarker(ByVal fn As Integer, ByVal Mn As Integer, ByVal e As PrintPageEventArgs)
-        Dim Obj As New Mr_Smith_common
         Dim Mkr As New Mr_Smith_Marker
 
         Dim Impedance As COMPLEX
@@ -567,7 +561,6 @@ Public Class Print_Chart
 
     Private Sub CircleQ(ByVal QF As Double, ByVal c As Integer, ByVal e As PrintPageEventArgs)
         Dim PrnGraph As New Print_Graph
-        Dim Obj As New Mr_Smith_common
 
         Dim X0 As Double = 0
         Dim Y0 As Double = 0
@@ -702,7 +695,6 @@ Public Class Print_Chart
     Private Function GenPrintTxtZ(ByVal R As Double, ByVal X As Double, ByVal C As Integer, ByVal tp As Integer) As String
         Dim u As New UTL1
 
-        Dim Obj As New Mr_Smith_common
 
         Dim rr As String, rx As String
         Dim s As String

@@ -210,7 +210,6 @@ Public Class Print_Graph
         pen1.Dispose()
     End Sub
     Friend Sub markNO(ByVal X As Double, ByVal Y As Double, ByVal frq As Integer, ByVal no As Integer, ByVal TxtMode As Integer, ByVal e As PrintPageEventArgs)
-        Dim mk As New Mr_Smith_common
         Dim TXT As System.Drawing.SolidBrush
         TXT = New System.Drawing.SolidBrush(System.Drawing.Color.Black)
         Dim font1 As System.Drawing.Font

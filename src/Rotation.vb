@@ -73,7 +73,6 @@ Public Class Rotation
 
     Private Sub DrawExtention(Lo As Boolean, ByRef MainWindow As PictureBox, ByVal frequency As Double)
 
-        Dim Sp As Mr_Smith_common = New Mr_Smith_common
         Dim Util1 As UTL1 = New UTL1
         Dim ElValue As Double
         Dim Plot As Plot_Graph = New Plot_Graph
@@ -108,7 +107,6 @@ Public Class Rotation
 
     Private Sub DrawExtentionP(Lo As Boolean, ByRef MainWindow As PictureBox, ByVal frequency As Double)
 
-        Dim Sp As Mr_Smith_common = New Mr_Smith_common
         Dim Util1 As UTL1 = New UTL1
         Dim Util2 As UTL2 = New UTL2
 
@@ -147,7 +145,6 @@ Public Class Rotation
 
     Private Sub DrawExtentionW(Lo As Boolean, ByRef MainWindow As PictureBox, ByVal frequency As Double)
 
-        Dim Sp As Mr_Smith_common = New Mr_Smith_common
         Dim Util1 As UTL1 = New UTL1
         Dim Util2 As UTL2 = New UTL2
 
@@ -271,7 +268,6 @@ Public Class Rotation
     ''' </summary>
     Sub DrawSerial_jX(L As Boolean, ByRef MainWindow As PictureBox, Im As Double)
 
-        Dim Sp As Mr_Smith_common = New Mr_Smith_common
         Dim Plot As Plot_Graph = New Plot_Graph
         Dim Chart As Draw_Chart = New Draw_Chart
 
@@ -292,7 +288,6 @@ Public Class Rotation
 
     Sub DrawSerial_R(L As Boolean, ByRef MainWindow As PictureBox, Re As Double)
 
-        Dim Sp As Mr_Smith_common = New Mr_Smith_common
         Dim Plot As Plot_Graph = New Plot_Graph
         Dim Chart As Draw_Chart = New Draw_Chart
 
@@ -313,7 +308,6 @@ Public Class Rotation
 
     Sub DrawSerial_Z(L As Boolean, ByRef MainWindow As PictureBox, Re As Double, Im As Double)
 
-        Dim Sp As Mr_Smith_common = New Mr_Smith_common
         Dim Plot As Plot_Graph = New Plot_Graph
         Dim Chart As Draw_Chart = New Draw_Chart
 
@@ -393,7 +387,6 @@ Public Class Rotation
 
     Sub InitTmp(Frq As Integer)
 
-        Dim Sp As Mr_Smith_common = New Mr_Smith_common
         Dim Fm As Mr_Smith_Marker = New Mr_Smith_Marker
 
         Dim Re As Double
@@ -430,10 +423,7 @@ Public Class Rotation
 #Region "マーカ設定"
     Public Sub RotateMkrSetY(Mk As Boolean, frq As Short, RotateMkr As String)
 
-        Dim Sp As Mr_Smith_common = New Mr_Smith_common
         Dim Fm As Mr_Smith_Marker = New Mr_Smith_Marker
-        Dim Plot As Plot_Graph = New Plot_Graph
-        Dim mRote As Draw_Chart = New Draw_Chart
         Dim Util1 As UTL1 = New UTL1
         Dim EL As COMPLEX
         EL.Re = Util1.KMG(ParamRotate.ElValue)
@@ -447,10 +437,7 @@ Public Class Rotation
 
     Public Sub RotateMkrSetZ(Mk As Boolean, frq As Short, RotateMkr As String)
 
-        Dim Sp As Mr_Smith_common = New Mr_Smith_common
         Dim Fm As Mr_Smith_Marker = New Mr_Smith_Marker
-        Dim Plot As Plot_Graph = New Plot_Graph
-        Dim mRote As Draw_Chart = New Draw_Chart
         Dim Util1 As UTL1 = New UTL1
         Dim EL As COMPLEX
         EL.Re = Util1.KMG(ParamRotate.ElValue)

@@ -81,7 +81,6 @@ Public Class SetCondition
     ''' </summary>
     Private Function Chk_Sys_Paramater() As Boolean
         'システムパラメータに不備があればFalseをセット
-        Dim UTL1 As New UTL1
         Chk_Sys_Paramater = True
         If InputStartFrq <= 0# Then Chk_Sys_Paramater = False
         If InputZoRe <= 0.0# Then Chk_Sys_Paramater = False
@@ -95,7 +94,6 @@ Public Class SetCondition
 
     Private Sub OK_button_Click(sender As Object, e As System.EventArgs) Handles OK_button.Click
         Dim i As Integer, cond_set As Boolean
-        Dim UTL1 As New UTL1
         Dim MkrTbl As New Mr_Smith_Marker
         Dim point_step As Double
 

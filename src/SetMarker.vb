@@ -1,7 +1,6 @@
 Public Class SetMarker
     Private Sub SetMarker_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
         'ダイアログデータ呼び出し
-        Dim cmn As New Mr_Smith_common
         ' Instances are created only to call their methods; the marker state itself is held in
         ' shared members of Mr_Smith_common.
         Dim MSmith_Marker As New Mr_Smith_Marker
@@ -106,7 +105,6 @@ Public Class SetMarker
     ''' decides whether OK may be pressed.
     ''' </summary>
     Private Sub RepeatMarkerSetting()
-        Dim cmn As New Mr_Smith_common
         Dim MSmith_Marker As New Mr_Smith_Marker
         Dim utl As New UTL1
         Dim Sts As MarkerSettingStatus = Mr_Smith_common.MkrSetSts
@@ -211,7 +209,6 @@ Public Class SetMarker
     Private Sub InitMarkerSettingTxtBox(Comment As String)
         'インピーダンススミスチャートの場合の初期設定
         Dim cmn As New Mr_Smith_common
-        Dim utl As New UTL1
         Dim ZM As COMPLEX
         Dim Dtp As Integer
         Dim Sts As Integer = Mr_Smith_common.MkrSetSts.Command
@@ -472,7 +469,6 @@ Public Class SetMarker
     End Sub
 
     Private Sub frequency_MouseClick(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles frequency.MouseClick
-        Dim cmn As New Mr_Smith_common
 
         ' A mouse value always applies to every frequency, so any click restores the full
         ' selection.

@@ -90,7 +90,6 @@ Public Class SetRotate
     End Sub
 
     Private Sub CanselButton_Click(sender As Object, e As EventArgs) Handles CanselButton.Click
-        Dim DC As New Draw_Chart
         ' Clearing FragR drops the preview, and no marker is added.
         If ParamRotate.FragR = True Then
             ParamRotate.FragR = False
@@ -249,7 +248,6 @@ Public Class SetRotate
     Private Sub ResetScroll()
         Dim RT As New Rotation
         Dim MM As New Mr_Smith_common
-        Dim UTL As New UTL1
         Dim wkText As String
         Dim Ret As Integer
         Dim SX As Integer = 4

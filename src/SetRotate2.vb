@@ -59,7 +59,6 @@ Public Class SetRotate2
     Private Sub ResetScrollIm()
         Dim Rt As New Rotation
         Dim cmn As New Mr_Smith_common
-        Dim utl As New UTL1
         Dim Count As Integer
         Dim StrTemp As String = ElementValueIm.Text
 
@@ -76,7 +75,6 @@ Public Class SetRotate2
     Private Sub ResetScrollRe()
         Dim Rt As New Rotation
         Dim cmn As New Mr_Smith_common
-        Dim utl As New UTL1
         Dim Count As Integer
         Dim StrTemp As String = ElementValueRe.Text
 
@@ -106,7 +104,6 @@ Public Class SetRotate2
 
     Private Sub SetButton_Click(sender As Object, e As EventArgs) Handles SetButton.Click
         Dim draw As New Draw_Chart
-        Dim utl As New UTL1
 
         ' Both boxes are run through the scroll-bar sync first, so the values stored below are the
         ' text after SetCountSTD/SetCountSTD2.
@@ -175,7 +172,6 @@ Public Class SetRotate2
 
     'CanselButtonClicked
     Private Sub CanselButton_Click(sender As Object, e As EventArgs) Handles CanselButton.Click
-        Dim draw As New Draw_Chart
 
         If ParamRotate.FragR = True Then
             ParamRotate.FragR = False

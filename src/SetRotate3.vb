@@ -120,7 +120,6 @@ Public Class SetRotate3
         Me.Dispose()
     End Sub
     Private Sub CanselButton_Click(sender As System.Object, e As System.EventArgs) Handles CanselButton.Click
-        Dim dc1 As New Draw_Chart
         If ParamRotate.FragR = True Then
             ParamRotate.FragR = False
         End If
@@ -203,7 +202,6 @@ Public Class SetRotate3
     Private Sub ResetScrollZL()
         Dim rot1 As New Rotation
         Dim cmn As New Mr_Smith_common
-        Dim util1 As New UTL1
         Dim vStr As String = ElementValueZL.Text
         Dim sbValue1 As Integer
 
@@ -219,7 +217,6 @@ Public Class SetRotate3
     Private Sub ResetScrollLn()
         Dim rot1 As New Rotation
         Dim cmn As New Mr_Smith_common
-        Dim util1 As New UTL1
         Dim vStr As String
 
         Const ModeElectricLength As Integer = 21        'Ln
