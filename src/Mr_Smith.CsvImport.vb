@@ -167,7 +167,7 @@ LoadError:
         Dim cnt As Integer
         Dim OldJobName As String = JobName
         '20171026 2D
-        If LastCursor < 128 Then
+        If LastCursor < MaxCursor Then
             OpenFileDialog1.Title = "ユーザ定義カーソルのインポート"
             OpenFileDialog1.AddExtension = True
             OpenFileDialog1.DefaultExt = "csv"

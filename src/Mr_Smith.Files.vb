@@ -116,7 +116,7 @@ Partial Public Class Mr_Smith
         Input(1, Mr_Smith_common.LastCursor)
         Dim LastCrs As Short = Mr_Smith_common.LastCursor
         ' This gives 129 slots (0 to 128), so LastCursor above 128 ends in FILE_ERROR.
-        ReDim Mr_Smith_common.CsrRec(128)
+        ReDim Mr_Smith_common.CsrRec(MaxCursor)
         For i = 0 To LastCrs
             Input(1, Mr_Smith_common.CsrRec(i).MkrNum)
             Input(1, Mr_Smith_common.CsrRec(i).Operand.Im)

@@ -361,7 +361,7 @@ Partial Public Class Mr_Smith
 
         Smithy = LastCursor
         ' Cursor table limit. The same 128 is used by CircleDrawEnable and the SWR/Q handlers.
-        Maxy = 128
+        Maxy = MaxCursor
         If (Smithy >= Maxy) Then
             Beep()
             Return False
@@ -395,7 +395,7 @@ Partial Public Class Mr_Smith
     End Function
     Private Sub CircleDrawEnable(ByVal G As Boolean)
         ' Once the table is full, every draw item stays disabled, whatever G is.
-        If LastCursor < 128 Then
+        If LastCursor < MaxCursor Then
         Else
             G = False
         End If
@@ -596,7 +596,7 @@ Partial Public Class Mr_Smith
         Dim MaxC As Integer
         Dim Idx As Integer
 
-        MaxC = 128
+        MaxC = MaxCursor
         ' The count is taken before the dialog, so an increase afterwards shows that the dialog
         ' added a cursor.
         Idx = LastCursor
@@ -627,7 +627,7 @@ Partial Public Class Mr_Smith
         Dim MaxC As Integer 'カーソルの最大数
 
         ' The enable state is based on the count left after the dialog's erases.
-        MaxC = 128
+        MaxC = MaxCursor
         SetDialogPosition() 'ダイアログの位置の計算
         OptMenu.Mode = CStr(CsrSWR)
         EraseSWR.ShowDialog()
@@ -647,7 +647,7 @@ Partial Public Class Mr_Smith
         Dim Tmp As Integer 'カーサの数
         Dim MaxC As Integer 'カーソルの最大数
 
-        MaxC = 128
+        MaxC = MaxCursor
         Tmp = LastCursor
         If LastCursor >= MaxC Then
             Beep()
@@ -674,7 +674,7 @@ Partial Public Class Mr_Smith
         Dim EraseSWR As New EraseSWR
         Dim MaxC As Integer 'カーソルの最大数
 
-        MaxC = 128
+        MaxC = MaxCursor
         SetDialogPosition() 'ダイアログの位置の計算
         OptMenu.Mode = CStr(CsrQ)
         EraseSWR.ShowDialog()
@@ -692,7 +692,7 @@ Partial Public Class Mr_Smith
         Dim EraseSWR As New EraseSWR
         Dim MaxC As Integer 'カーソルの最大数
 
-        MaxC = 128
+        MaxC = MaxCursor
         SetDialogPosition() 'ダイアログの位置の計算
         OptMenu.Mode = CStr(CsrIpt)
         EraseSWR.ShowDialog()

@@ -63,7 +63,7 @@ Public Class Mr_Smith_Marker
 
         ' Slot 31 is the highest of the 32 slots. Once it is filled at every point, no further
         ' marker is allowed.
-        marknum = 32
+        marknum = MaxMarker
         If (MkrNum >= (marknum - 1)) And (ChkAllFrqMkrSetting = True) Then
 
             Beep()

@@ -105,7 +105,7 @@ Public Class Mr_Smith_common
     ''' <summary>
     ''' Indices 0..128 cover MaxCursor inclusive, matching the LastCursor &lt;= MaxCursor test.
     ''' </summary>
-    Friend Shared CsrRec(128) As CursorStatus
+    Friend Shared CsrRec(MaxCursor) As CursorStatus
     Friend Shared CsrTable(128, 129) As COMPLEX
     Friend Shared LastCsrTable As Integer = 0
     Friend Shared PrintPageCount As Integer = 0
