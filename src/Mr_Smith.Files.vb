@@ -124,7 +124,7 @@ Partial Public Class Mr_Smith
             Input(1, Mr_Smith_common.CsrRec(i).Operation)
             ' The cursor table follows in the file only when some record is CsrSetOverLay.
             ' SaveMkrSmt uses the same test, so the two must stay in step.
-            If Mr_Smith_common.CsrRec(i).Operation = Operate.CsrSetOverLay Then
+            If Mr_Smith_common.CsrRec(i).Operation = CsrIpt Then
                 CursorOperation = True
             End If
         Next
@@ -340,7 +340,7 @@ FILE_ERROR:
                 Write(1, Mr_Smith_common.CsrRec(i).Operand.Im)
                 Write(1, Mr_Smith_common.CsrRec(i).Operand.Re)
                 Write(1, Mr_Smith_common.CsrRec(i).Operation)
-                If Mr_Smith_common.CsrRec(i).Operation = Operate.CsrSetOverLay Then
+                If Mr_Smith_common.CsrRec(i).Operation = CsrIpt Then
                     ExistCursorOperation = True
                 End If
             Next
@@ -351,7 +351,7 @@ FILE_ERROR:
         Write(1, Mr_Smith_common.CsrRec(LastCrs).Operand.Im)
         Write(1, Mr_Smith_common.CsrRec(LastCrs).Operand.Re)
         WriteLine(1, Mr_Smith_common.CsrRec(LastCrs).Operation)
-        If Mr_Smith_common.CsrRec(LastCrs).Operation = Operate.CsrSetOverLay Then ExistCursorOperation = True
+        If Mr_Smith_common.CsrRec(LastCrs).Operation = CsrIpt Then ExistCursorOperation = True
         'カーソルテーブルを書き込み
         If ExistCursorOperation Then
             WriteLine(1, Mr_Smith_common.LastCsrTable)

@@ -18,11 +18,11 @@ Public Class Print_Chart
 
         ' A chart type other than these three draws no chart.
         Select Case Sys.ChartType
-            Case ChartKind.Chart_Z
+            Case chZ
                 DrawChartZ(e)
-            Case ChartKind.Chart_Y
+            Case chY
                 DrawChartY(e)
-            Case ChartKind.Chart_I
+            Case chI
                 DrawChartI(e)
         End Select
 
@@ -89,19 +89,19 @@ Public Class Print_Chart
         For i = 0 To LastCursor
 
             Select Case CsrRec(i).Operation
-                Case CsrOperation.x
+                Case CsrConstR
                     Mkr.LoadMarker(Active_frq, CsrRec(i).MkrNum, mkZ, Rs, Xs)
                     PrnGraph.plotX(Rs, rmin, rmax, 31, 1, e)            '   定抵抗円
-                Case CsrOperation.b
+                Case CsrConstG
                     Mkr.LoadMarker(Active_frq, CsrRec(i).MkrNum, mkY, Gp, Bp)
                     PrnGraph.plotB(Gp, xmin, xmax, 31, 1, e)            '   定抵抗円
-                Case CsrOperation.r
+                Case CsrConstX
                     Mkr.LoadMarker(Active_frq, CsrRec(i).MkrNum, mkZ, Rs, Xs)
                     PrnGraph.plotR(0, rmax, Xs, 400, 31, 1, e)          '   定高周波抵抗円
-                Case CsrOperation.g
+                Case CsrConstB
                     Mkr.LoadMarker(Active_frq, CsrRec(i).MkrNum, mkY, Gp, Bp)
                     PrnGraph.plotG(0, xmax, Bp, 400, 31, 1, e)          '   定高周波コンダクタンス円
-                Case CsrOperation.rx
+                Case CsrConj
                     Mkr.LoadMarker(0, CsrRec(i).MkrNum, mkG, Impedance.Re, Impedance.Im)
                     ' Every point in this branch is plotted with its imaginary part negated, both
                     ' in the single-point case and in the sweep.
@@ -133,10 +133,10 @@ Public Class Print_Chart
                     ' on.
                     Enable.Circle.EraseCsr.EraseConj = True
 
-                Case CsrOperation.s             '   定VSWRサークル
+                Case CsrSWR             '   定VSWRサークル
                     CircleSWR(CsrRec(i).Operand.Re, 41, e)
 
-                Case CsrOperation.Q             '   定Q線
+                Case CsrQ             '   定Q線
                     CircleQ(CsrRec(i).Operand.Re, 42, e)
 
             End Select
@@ -200,7 +200,7 @@ Public Class Print_Chart
 
         '   Plate_Cが選ばれていた場合の処理
         '   *****************************************
-        If CsrRec(0).Operation <> CsrOperation.none Then
+        If CsrRec(0).Operation <> opNew Then
             DrawCircle(e)
         End If
 
@@ -384,25 +384,25 @@ Public Class Print_Chart
             ' Status 255 makes LoadMarker return the marker's operation, which picks the trace
             ' routine. Operations not listed here are skipped.
             Select Case Mkr.LoadMarker(fn, i, opNop, R, X).Operation
-                Case MkrOperation.none
+                Case opNew
                     PrintNewMarker(i, e)
-                Case MkrOperation.r,
-                        MkrOperation.x,
-                        MkrOperation.b,
-                        MkrOperation.bs,
-                        MkrOperation.rs
+                Case opSerialR,
+                        opSerialL,
+                        opSerialC,
+                        opSerialX,
+                        opSerialY
                     TraceZmarker(fn, i, e)
-                Case MkrOperation.g,
-                        MkrOperation.Ls,
-                        MkrOperation.Cs,
-                        MkrOperation.gs,
-                        MkrOperation.Rp
+                Case opPararelR,
+                        opPararelL,
+                        opPararelC,
+                        opPararelX,
+                        opPararelZ
                     TraceYmarker(fn, i, e)
-                Case MkrOperation.Ld
+                Case opConnTL_d
                     TraceLDmarker(fn, i, e)
-                Case MkrOperation.Lw
+                Case opConnTL_l
                     TraceLWmarker(fn, i, e)
-                Case MkrOperation.Lm
+                Case opConnTL_m
                     TraceLMmarker(fn, i, e)
             End Select
         Next i
