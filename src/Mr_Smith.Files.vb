@@ -231,32 +231,23 @@ FILE_ERROR:
             ' other ending writes nothing and reports the failure. Only a saved .smt file becomes
             ' the job's file; the text exports keep JobName.
             Ext = LCase(Microsoft.VisualBasic.Right(Mr_Smith_common.JobName, 3))
-            If Ext <> "smt" AndAlso Ext <> "txt" AndAlso Ext <> "csv" Then
-                Mr_Smith_common.JobName = OldJobName
-                DskErrMsg("計算結果を保存", "保存に失敗しました")
-                Exit Sub
-            End If
             If Ext = "smt" Then
-                If Not SaveMkrSmt() Then
-                    Mr_Smith_common.JobName = OldJobName
+                If SaveMkrSmt() Then
+                    ' Only the .smt format counts as saving the calculation. Text exports leave
+                    ' MkrSave and the title unchanged.
+                    Mr_Smith_common.MkrSave = True
+                    Text = Mr_Smith_common.Sys.Title & " [" & Mr_Smith_common.JobName & "]"
                     Exit Sub
                 End If
-                ' Only the .smt format counts as saving the calculation. Text exports leave
-                ' MkrSave and the title unchanged.
-                Mr_Smith_common.MkrSave = True
-                Text = Mr_Smith_common.Sys.Title & " [" & Mr_Smith_common.JobName & "]"
-                Exit Sub
-            End If
-            If Ext = "txt" Then
+            ElseIf Ext = "txt" Then
                 SaveMkrTxt()
-                Mr_Smith_common.JobName = OldJobName
-                Exit Sub
-            End If
-            If Ext = "csv" Then
+            ElseIf Ext = "csv" Then
                 SaveMkrTxtZ()
-                Mr_Smith_common.JobName = OldJobName
-                Exit Sub
+            Else
+                DskErrMsg("計算結果を保存", "保存に失敗しました")
             End If
+            ' A text export, a failed save and an unknown ending keep the job's file name.
+            Mr_Smith_common.JobName = OldJobName
         End If
     End Sub
     Private Function SaveMkrSmt() As Boolean
